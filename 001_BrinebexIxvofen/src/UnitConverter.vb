@@ -618,7 +618,7 @@ Public NotInheritable Class UnitConverter
 
         For Each unitNode As Xml.XmlNode In catNode.SelectNodes("Unit")
           Dim unitName As String = unitNode.Attributes("name").Value
-          Dim unitItem As UnitData = unitCat.Unit(unitName)
+          Dim unitItem As UnitData = unitCat.UnitByName(unitName)
           ' A new unit takes empty strings for any attribute it omits. An existing unit keeps
           ' its current value for each attribute that is absent or empty.
           If unitItem Is Nothing Then

@@ -1,7 +1,6 @@
 Option Compare Text
 Option Explicit On
 
-Namespace DRARONIX.Utility
 Public Class ExpressionEvaluator
     Public Delegate Sub ValueObtainingEventHandler(ByVal sender As Object, ByVal e As ValueObtainingEventArgs)
     Public Delegate Sub ValueObtainedEventHandler(ByVal sender As Object, ByVal e As ValueObtainedEventArgs)
@@ -473,4 +472,3 @@ Public Class ExpressionEvaluator
         End Select
     End Function
 End Class
-End Namespace

@@ -2,7 +2,6 @@ Imports System.Text
 Imports System.Runtime.InteropServices
 Imports System.Reflection
 
-Namespace DRARONIX.Utility
 Public Class PathUtil
 
 #Region "Compact a path"
@@ -108,4 +107,3 @@ Public Class PathUtil
     End Function
 
 End Class
-End Namespace
