@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+0a7bb5a3cda12dfaeaf971daa9667148a7c7a880"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+a8e4f5e69daee9958291f8cf30f1081594474263"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
