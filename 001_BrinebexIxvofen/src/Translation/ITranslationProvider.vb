@@ -28,3 +28,15 @@ Namespace Translation
   End Interface
 
 End Namespace
+
+Namespace Translation
+
+  Public Module TranslationProviderExtensions
+    ''' <summary>Typed form of ITranslationProvider.GetTranslator.</summary>
+    <Runtime.CompilerServices.Extension()>
+    Public Function GetTranslator(Of T)(ByVal provider As ITranslationProvider) As T
+      Return DirectCast(provider.GetTranslator(GetType(T)), T)
+    End Function
+  End Module
+
+End Namespace

@@ -71,13 +71,10 @@ Namespace Translation
         ''' Gets the requested Translator object.
         ''' </summary>
         ''' <param name="type"></param>
-        ''' <returns>If <paramref name="type"/> specifies the ITranslationProvider interface, returns Me; otherwise returns <c>Nothing</c>.</returns>
+        ''' <returns>If <paramref name="type"/> specifies the ITranslationProvider or ITranslator interface, returns Me; otherwise returns <c>Nothing</c>.</returns>
         ''' <remarks>Implementation of ITranslationProvider.GetTranslator.</remarks>
         Public Function GetTranslator(ByVal type As Type) As Object Implements ITranslationProvider.GetTranslator
-            ' Only the ITranslationProvider type returns Me. The shared Translate overload
-            ' requests ITranslator, which gets Nothing here, so that overload uses Default when
-            ' given this class.
-            If type Is GetType(ITranslationProvider) Then Return Me
+            If type Is GetType(ITranslationProvider) OrElse type Is GetType(ITranslator) Then Return Me
             Return Nothing
         End Function
 

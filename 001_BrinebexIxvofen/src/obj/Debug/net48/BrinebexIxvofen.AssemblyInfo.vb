@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+a8e4f5e69daee9958291f8cf30f1081594474263"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+e97ba2c5faaa99f3c40963c2bdd247767a2f3e0f"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("Brinebex.Ixvofen"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
