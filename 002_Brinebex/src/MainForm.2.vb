@@ -468,17 +468,17 @@ Partial Public Class MainForm
   Private Sub SetUpListViewColumns()
   End Sub
 
-  Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
     Close()
   End Sub
 
 #Region "View Menu Handlers"
 
-  Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolBarToolStripMenuItem.Click
     ToolBarToolStripMenuItem.Checked = Not ToolBarToolStripMenuItem.Checked
   End Sub
 
-  Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBarToolStripMenuItem.Click
   End Sub
 
   Private Sub ToggleFoldersVisible()
@@ -488,16 +488,16 @@ Partial Public Class MainForm
     TabControl1.Invalidate()
   End Sub
 
-  Private Sub SplitContainer_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
+  Private Sub SplitContainer_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainer.SplitterMoved
     'This call stops the tab color-fill going wrong when the splitter is moved.
     TabControl1.Invalidate()
   End Sub
 
-  Private Sub FoldersToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+  Private Sub FoldersToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FoldersToolStripMenuItem.Click
     ToggleFoldersVisible()
   End Sub
 
-  Private Sub TreeView_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+  Private Sub TreeView_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView.AfterSelect
     If e.Node.Tag IsNot Nothing Then
       If TypeOf (e.Node.Tag) Is ProjectItem Then
         Dim item = DirectCast(e.Node.Tag, ProjectItem)
@@ -594,7 +594,7 @@ Partial Public Class MainForm
     End If
   End Sub
 
-  Private Sub TreeView_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+  Private Sub TreeView_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView.NodeMouseClick
     Dim ea As New TreeViewEventArgs(e.Node, TreeViewAction.ByMouse)
     ' A click on the node that is already selected raises no AfterSelect, so the handler is run
     ' here directly.

@@ -72,7 +72,7 @@ Partial Public Class MainForm
     ''' copy nothing. The specification grid is always copied whole, the results grid only when
     ''' chosen. The copy mode is set first because GetClipboardContent reads it.
     ''' </summary>
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
         If CopyOptions.ShowDialog() = DialogResult.OK Then
             If (Me.TabControl1.SelectedIndex = 1) Then
                 If CopyOptions.EntireGridButton.Checked Then Me.ResultsGrid.SelectAll()
@@ -99,7 +99,7 @@ Partial Public Class MainForm
     ''' The product type is kept in My.Settings.LastProductType and the filter text in a local. Both
     ''' are reapplied after ConfigureUI so the current selection survives the dialog.
     ''' </summary>
-    Private Sub OptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptionsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionsToolStripMenuItem.Click
         ' Need to remember the current product type and model for next execution
         OptionsForm.TabControl1.SelectedIndex = 1
         My.Settings.LastProductType = Me.ProductType
@@ -261,7 +261,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub TreeView_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
+    Private Sub TreeView_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView.NodeMouseDoubleClick
         ' Only the root node, the project, opens properties.
         If e.Node Is Me.TreeView.Nodes(0) Then
             'Do properties
@@ -426,21 +426,21 @@ Partial Public Class MainForm
         projectNode.ExpandAll()
     End Sub
 
-    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
         NewProject()
     End Sub
 
     '///////////////////////
     '// Open project menu
     '///////////////////////
-    Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
         OpenProject()
     End Sub
 
     '///////////////////////
     '// Save project menu
     '///////////////////////
-    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
         SaveProject()
     End Sub
 
@@ -451,7 +451,7 @@ Partial Public Class MainForm
     '///////////////////////
     '// Save project as menu
     '///////////////////////
-    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SaveAsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsToolStripMenuItem.Click
         SaveProjectAs()
     End Sub
 
@@ -587,7 +587,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub TreeView_AfterLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs)
+    Private Sub TreeView_AfterLabelEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.NodeLabelEditEventArgs) Handles TreeView.AfterLabelEdit
         ' Label is Nothing when the edit is cancelled or unchanged. An empty name is ignored as
         ' well.
         If String.IsNullOrEmpty(e.Label) Then Exit Sub

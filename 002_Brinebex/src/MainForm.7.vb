@@ -184,7 +184,7 @@ Partial Public Class MainForm
     End If
   End Sub
 
-  Private Sub TreeView_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+  Private Sub TreeView_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TreeView.DragEnter
     If e.Data.GetDataPresent(GetType(DataGridView)) Then
       e.Effect = DragDropEffects.Copy
     Else
@@ -192,17 +192,17 @@ Partial Public Class MainForm
     End If
   End Sub
 
-  Private Sub TreeView_DragLeave(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub TreeView_DragLeave(ByVal sender As Object, ByVal e As EventArgs) Handles TreeView.DragLeave
   End Sub
 
   ''' <summary>
   ''' Reuses the Add To Project handler. The sender is the tree view, not the menu item.
   ''' </summary>
-  Private Sub TreeView_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+  Private Sub TreeView_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles TreeView.DragDrop
     AddToProjectToolStripMenuItem_Click(sender, e)
   End Sub
 
-  Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs)
+  Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
     SplashScreen1.StartPosition = FormStartPosition.CenterParent
     SplashScreen1.CloseLabel.Visible = True
     SplashScreen1.ShowDialog()
@@ -598,7 +598,5 @@ Partial Public Class MainForm
     If form.ShowDialog() = DialogResult.OK Then
     End If
   End Sub
-
-  Private Delegate Sub UpdaterDelegate(sender As Object)
 
 End Class

@@ -32,20 +32,20 @@ Partial Class RecalcForm
         Me.ConnDataPanel = New System.Windows.Forms.Panel
         Me.SectionsLabel = New System.Windows.Forms.Label
         Me.ConnTypeLabel = New System.Windows.Forms.Label
-        Me.Sections = New DRADEVOControls.Controls.ValueWithUnits
+        Me.Sections = New ValueWithUnits
         Me.ConnType = New System.Windows.Forms.ComboBox
         Me.DutyPanel = New System.Windows.Forms.Panel
         Me.DutyLabel = New System.Windows.Forms.Label
-        Me.Duty = New DRADEVOControls.Controls.ValueWithUnits
+        Me.Duty = New ValueWithUnits
         Me.AirOnPanel = New System.Windows.Forms.Panel
-        Me.AirOn = New DRADEVOControls.Controls.ValueWithUnits
+        Me.AirOn = New ValueWithUnits
         Me.FluidDataPanel = New System.Windows.Forms.Panel
         Me.FlowRateLabel = New System.Windows.Forms.Label
         Me.FluidOffLabel = New System.Windows.Forms.Label
         Me.FluidOnLabel = New System.Windows.Forms.Label
-        Me.FlowRate = New DRADEVOControls.Controls.ValueWithUnits
-        Me.FluidOff = New DRADEVOControls.Controls.ValueWithUnits
-        Me.FluidOn = New DRADEVOControls.Controls.ValueWithUnits
+        Me.FlowRate = New ValueWithUnits
+        Me.FluidOff = New ValueWithUnits
+        Me.FluidOn = New ValueWithUnits
         Me.TableLayoutPanel1.SuspendLayout()
         Me.ConnDataPanel.SuspendLayout()
         Me.DutyPanel.SuspendLayout()
@@ -380,22 +380,22 @@ Partial Class RecalcForm
     Friend WithEvents RecalcPrompt As System.Windows.Forms.Label
     Friend WithEvents RecalcChoiceList As System.Windows.Forms.ComboBox
     Friend WithEvents RecalcRevisedPrompt As System.Windows.Forms.Label
-    Friend WithEvents AirOn As DRADEVOControls.Controls.ValueWithUnits
+    Friend WithEvents AirOn As ValueWithUnits
     Friend WithEvents AirOnLabel As System.Windows.Forms.Label
     Friend WithEvents ConnDataPanel As System.Windows.Forms.Panel
     Friend WithEvents SectionsLabel As System.Windows.Forms.Label
     Friend WithEvents ConnTypeLabel As System.Windows.Forms.Label
-    Friend WithEvents Sections As DRADEVOControls.Controls.ValueWithUnits
+    Friend WithEvents Sections As ValueWithUnits
     Friend WithEvents ConnType As System.Windows.Forms.ComboBox
     Friend WithEvents DutyPanel As System.Windows.Forms.Panel
     Friend WithEvents DutyLabel As System.Windows.Forms.Label
-    Friend WithEvents Duty As DRADEVOControls.Controls.ValueWithUnits
+    Friend WithEvents Duty As ValueWithUnits
     Friend WithEvents AirOnPanel As System.Windows.Forms.Panel
     Friend WithEvents FluidDataPanel As System.Windows.Forms.Panel
     Friend WithEvents FlowRateLabel As System.Windows.Forms.Label
     Friend WithEvents FluidOffLabel As System.Windows.Forms.Label
     Friend WithEvents FluidOnLabel As System.Windows.Forms.Label
-    Friend WithEvents FlowRate As DRADEVOControls.Controls.ValueWithUnits
-    Friend WithEvents FluidOff As DRADEVOControls.Controls.ValueWithUnits
-    Friend WithEvents FluidOn As DRADEVOControls.Controls.ValueWithUnits
+    Friend WithEvents FlowRate As ValueWithUnits
+    Friend WithEvents FluidOff As ValueWithUnits
+    Friend WithEvents FluidOn As ValueWithUnits
 End Class

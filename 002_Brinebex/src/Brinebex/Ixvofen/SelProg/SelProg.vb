@@ -13,7 +13,7 @@ Namespace Brinebex.Ixvofen.SelProg
     ''' comparer ignores case, so "Flow" and "FLOW" are one entry.
     ''' </summary>
     Public Class VariableCollection
-        Inherits KeyedCollection(Of String, IVariable)
+        Inherits System.Collections.ObjectModel.KeyedCollection(Of String, IVariable)
 
         Protected Overrides Function GetKeyForItem(ByVal item As IVariable) As String
             Return item.Variable.Name.ToLower

@@ -12,57 +12,16 @@ Imports DRARONIX.Utility
 Imports DRARONIX.Windows.Forms
 Imports DRADEVOProductSelector
 
-Namespace Brinebex.Ixvofen.SelProgNet
 
     Partial Public Class MainForm
         Inherits Form
 
 #Region "Fields"
 
-        Friend DiscountManager As DiscountManager
-        Friend MyTranslator As Translator
-
         Private LastDrycPercent As Double
         Private LastGlycPercent As Double
 
-        Friend ResultsDoc As System.Xml.XmlDataDocument
-        Friend ResultsDataset As DataSet
-        Private ResultsCount As Integer
-        Friend AlternativeResultsTable As DataTable
         Private CellFormattingHelper As ResultsGridCellFormattingHelper
-
-        Private ResultsGridCurrentRowKey As String
-        Private ResultsGridSelectedRowKeys As List(Of String)
-
-        Private SpecificationGridUnitSystem As String
-
-#End Region
-
-#Region "Controls"
-
-        Friend WithEvents StatusLabel As ToolStripStatusLabel
-        Friend WithEvents TabControl1 As TabControl
-        Friend WithEvents ResultsGrid As DataGridView
-        Friend WithEvents BindingSource1 As BindingSource
-        Friend WithEvents ViewDiagnostics As ToolStripMenuItem
-        Friend WithEvents DryCFluidList As ComboBox
-        Friend WithEvents DryCPercent As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCFluidList As ComboBox
-        Friend WithEvents GlyCPercent As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCDefrostList As ComboBox
-        Friend WithEvents GlyCDuty As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCMaterialList As ComboBox
-        Friend WithEvents GlyCAmbient As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCPressureDrop As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCFlowRate As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCOrientationList As ComboBox
-        Friend WithEvents GlyCSupplyList As ComboBox
-        Friend WithEvents GlyCFanTypeList As ComboBox
-        Friend WithEvents GlyCFPIList As ComboBox
-        Friend WithEvents ModelNameFilter As CueToolStripTextBox
-        Friend WithEvents GlyCFluidOut As CustomControls.ValueWithUnits
-        Friend WithEvents GlyCFluidIn As CustomControls.ValueWithUnits
-        Friend WithEvents CultureLabel As ToolStripStatusLabel
 
 #End Region
 
@@ -506,4 +465,3 @@ Namespace Brinebex.Ixvofen.SelProgNet
 
     End Class
 
-End Namespace

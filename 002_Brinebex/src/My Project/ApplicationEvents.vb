@@ -1,0 +1,15 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        ' An error that nothing else handles is shown in ApplicationErrorForm before the program ends.
+        Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
+            Dim form As New ApplicationErrorForm
+            form.Heading.Text = String.Format(form.Heading.Text, Application.Info.Title)
+            form.Details.Text = e.Exception.ToString()
+            form.ShowDialog()
+        End Sub
+
+    End Class
+
+End Namespace
