@@ -66,7 +66,7 @@ Public Class CustomizeGrid
 
         Label1.Text = Grid.Name
 
-        _Template = DRARONIX.Utility.PathUtil.LocateFile(MainForm.ProductType & "Template.xml")
+        _Template = Brinebex.Ixvofen.PathUtil.LocateFile(MainForm.ProductType & "Template.xml")
         _Xml = New System.Xml.XmlDataDocument()
         ' The schema is inferred before Load so the DataSet gets a "field" table to fill.
         Xml.DataSet.InferXmlSchema(Template, Nothing)

@@ -420,7 +420,7 @@ Partial Public Class MainForm
       Dim result As DialogResult = SaveProjectQuery()
 
       ' Abort from the save prompt leaves the current project untouched.
-      If result = Windows.Forms.DialogResult.Abort Then
+      If result = System.Windows.Forms.DialogResult.Abort Then
         Exit Sub
       End If
 

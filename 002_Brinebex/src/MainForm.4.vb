@@ -169,7 +169,7 @@ Partial Public Class MainForm
                         If cellvalue IsNot DBNull.Value Then cell.Value = cellvalue
 
                         If node.Attributes("unitcategory") IsNot Nothing Then
-                            Dim PhysicalQuantity As New Brinebex.Ixvofen.SelProg.Measurement(rowName, node.Attributes("unitcategory").Value)
+                            Dim PhysicalQuantity As New Brinebex.Ixvofen.SelProg.Variable(rowName, node.Attributes("unitcategory").Value)
                             ' The stored number is a base value shown in the unit of
                             ' SpecificationGridUnitSystem. The units cell gets that unit's symbol
                             ' even when the value is empty. Double.Parse here uses the current

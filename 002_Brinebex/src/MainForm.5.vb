@@ -289,6 +289,18 @@ Partial Public Class MainForm
     End Function
 
     ''' <summary>
+    ''' Adiabatic spray water control box options are named "ASWCB" followed by the control's type id,
+    ''' e.g. "ASWCB4"; a pump of series M4 takes the type 4 control and M5 the type 7.
+    ''' </summary>
+    Private Shared Function IsASWCBTypeId7Control(ByVal option_ As DataManager.Option) As Boolean
+        Return option_.Name.StartsWith("ASWCB7")
+    End Function
+
+    Private Shared Function IsASWCBTypeId4Control(ByVal option_ As DataManager.Option) As Boolean
+        Return option_.Name.StartsWith("ASWCB4")
+    End Function
+
+    ''' <summary>
     ''' Rows are matched on column 0 and the first match wins. Returns Nothing when no row matches.
     ''' </summary>
     Private Function GetSpecCell(ByVal col As Integer, ByVal rowName As String) As DataGridViewCell

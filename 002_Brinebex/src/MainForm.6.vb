@@ -176,10 +176,10 @@ Partial Public Class MainForm
     ''' comma.
     ''' </summary>
     Private Function ExcludeNonAdiabaticRanges(ByVal filterString As String) As String
-        If Not AdiabaticHelper.Item(ProductType).Enabled Then Return filterString
+        If Not AdiabaticHelper.Parameters(ProductType).Enabled Then Return filterString
         Dim buffer As New System.Text.StringBuilder(filterString)
 
-        For Each Range As Range In DataManager.Default.GetRanges(ProductType)
+        For Each Range As DataManager.Range In DataManager.Default.GetRanges(ProductType)
             If Not Range.AdiabaticOption Then
                 If buffer.Length > 0 Then buffer.Append(",")
                 buffer.Append("-")

@@ -130,7 +130,7 @@ Public Class PdfProducer
         ' Get an XGraphics object for drawing
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
         ' Create a font
-        Dim font As XFont = New XFont("Verdana", 20, XFontStyle.Bold)
+        Dim font As XFont = New XFont("Verdana", 20, XFontStyleEx.Bold)
         Dim pen As New XPen(XColor.FromArgb(255, 0, 0))
         gfx.DrawLine(pen, New XPoint(0, 0), New XPoint(page.Width.Point, page.Height.Point))
         gfx.DrawLine(pen, New XPoint(page.Width.Point, 0), New XPoint(0, page.Height.Point))
@@ -183,8 +183,6 @@ Public Class PdfProducer
         pdf.Info.Author = "Jane Example"
         Dim page As PdfPage = pdf.AddPage()
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
-        gfx.MUH = PdfFontEncoding.Unicode
-        gfx.MFEH = PdfFontEmbedding.Always
 
         Dim renderer As New DocumentRenderer(mig)
         renderer.PrepareDocument()
@@ -503,8 +501,6 @@ Public Class PdfProducer
                                                      XColors.Blue)
         ' The same two settings are applied again to every XGraphics created in the loop, so all
         ' pages match.
-        gfx.MUH = PdfFontEncoding.Unicode
-        gfx.MFEH = PdfFontEmbedding.Always
 
         ' PrepareDocument lays out the whole document once; PageCount is only meaningful after it.
         Dim renderer As New DocumentRenderer(mig)
@@ -526,8 +522,6 @@ Public Class PdfProducer
                 page = pdf.AddPage
                 page.Orientation = PageOrientation.Portrait
                 gfx = XGraphics.FromPdfPage(page)
-                gfx.MUH = PdfFontEncoding.Unicode
-                gfx.MFEH = PdfFontEmbedding.Always
             End If
         Next
 
@@ -840,8 +834,6 @@ Public Class PdfProducer
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
         ' Single bookmark for the options pages; no drawings follow in this report.
         Dim outline As PdfOutline = pdf.Outlines.Add("Options", page, True, PdfOutlineStyle.Bold, XColors.Blue)
-        gfx.MUH = PdfFontEncoding.Unicode
-        gfx.MFEH = PdfFontEmbedding.Always
 
         Dim renderer As New DocumentRenderer(mig)
         renderer.PrepareDocument()
@@ -859,8 +851,6 @@ Public Class PdfProducer
                 page = pdf.AddPage
                 page.Orientation = PageOrientation.Portrait
                 gfx = XGraphics.FromPdfPage(page)
-                gfx.MUH = PdfFontEncoding.Unicode
-                gfx.MFEH = PdfFontEmbedding.Always
             End If
         Next
 
@@ -1393,8 +1383,6 @@ Public Class PdfProducer
         page.Orientation = PageOrientation.Landscape
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
         Dim outline As PdfOutline = pdf.Outlines.Add("Results", page, True, PdfOutlineStyle.Bold, XColors.Blue)
-        gfx.MUH = PdfFontEncoding.Unicode
-        gfx.MFEH = PdfFontEmbedding.Always
 
         Dim renderer As New DocumentRenderer(mig)
         renderer.PrepareDocument()
@@ -1411,8 +1399,6 @@ Public Class PdfProducer
                 page = pdf.AddPage
                 page.Orientation = PageOrientation.Landscape
                 gfx = XGraphics.FromPdfPage(page)
-                gfx.MUH = PdfFontEncoding.Unicode
-                gfx.MFEH = PdfFontEmbedding.Always
             End If
         Next
 
@@ -1718,8 +1704,6 @@ Public Class PdfProducer
         ' Each grid gets its own top-level bookmark on its first page.
         Dim outline As PdfOutline = pdf.Outlines.Add(headerText, page, True, PdfOutlineStyle.Bold, XColors.Blue)
 
-        gfx.MUH = PdfFontEncoding.Unicode
-        gfx.MFEH = PdfFontEmbedding.Always
 
         Dim renderer As New DocumentRenderer(mig)
         Try
@@ -1749,8 +1733,6 @@ Public Class PdfProducer
                     page.Orientation = PageOrientation.Landscape
                 End If
                 gfx = XGraphics.FromPdfPage(page)
-                gfx.MUH = PdfFontEncoding.Unicode
-                gfx.MFEH = PdfFontEmbedding.Always
 
             End If
         Next

@@ -98,7 +98,7 @@ Namespace Brinebex.Ixvofen
 
     Protected ReadOnly Property AssemblyPath() As String
       Get
-        Return IO.Path.Combine(My.Application.Info.DirectoryPath, My.Application.Info.AssemblyName)
+        Return IO.Path.Combine(Global.My.Application.Info.DirectoryPath, Global.My.Application.Info.AssemblyName)
       End Get
     End Property
 
@@ -110,7 +110,7 @@ Namespace Brinebex.Ixvofen
 
     Public ReadOnly Property UpdaterConfigFile() As String
       Get
-        Return My.Application.Info.AssemblyName & "Updates.txt"
+        Return Global.My.Application.Info.AssemblyName & "Updates.txt"
       End Get
     End Property
 

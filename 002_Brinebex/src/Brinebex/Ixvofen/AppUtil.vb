@@ -10,7 +10,7 @@ Namespace Brinebex.Ixvofen
   Public Class AppUtil
 
     Public Shared Function HasCommandLineSwitch(ByVal switchName As String) As Boolean
-      For Each param As String In My.Application.CommandLineArgs
+      For Each param As String In Global.My.Application.CommandLineArgs
         If param.StartsWith("/") OrElse param.StartsWith("-") Then
           Dim pieces() As String = param.Remove(0, 1).Split(":"c)
           If (pieces.Length > 0) AndAlso (pieces(0) = switchName) Then
@@ -22,7 +22,7 @@ Namespace Brinebex.Ixvofen
     End Function
 
     Public Shared Function GetCommandLineSwitch(ByVal switchName As String) As String
-      For Each param As String In My.Application.CommandLineArgs
+      For Each param As String In Global.My.Application.CommandLineArgs
         If param.StartsWith("/") OrElse param.StartsWith("-") Then
           Dim pieces() As String = param.Remove(0, 1).Split(":"c)
           If (pieces.Length > 1) AndAlso (pieces(0) = switchName) Then
@@ -35,7 +35,7 @@ Namespace Brinebex.Ixvofen
 
     Public Shared Function GetCommandLineArgument(ByVal index As Integer) As String
       Dim counter As Integer = -1
-      For Each param As String In My.Application.CommandLineArgs
+      For Each param As String In Global.My.Application.CommandLineArgs
         If param.StartsWith("/") OrElse param.StartsWith("-") Then
           Continue For
         Else

@@ -106,7 +106,7 @@ Public Class LookupKey
     ''' Returns the key after the given one, MinValue when the given key is not present, and Nothing
     ''' after the last key.
     ''' </summary>
-    ReadOnly Property NextValue(ByVal key As Object) As Object
+    Default ReadOnly Property NextValue(ByVal key As Object) As Object
         Get
             Dim index As Integer
             index = Values.IndexOf(key)

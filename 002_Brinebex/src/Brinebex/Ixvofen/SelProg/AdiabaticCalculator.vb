@@ -19,7 +19,7 @@ Namespace Brinebex.Ixvofen.SelProg
 Public Class AdiabaticCalculator
 	Implements IFormattable
 #Region "Data Properties"
-	Protected HoursLookup As LookupTable
+	Protected HoursLookup As LookupTables.LookupTable
 	Protected AmbientProperties As AirProperties
 	Protected EffectiveProperties As AirProperties
 
@@ -378,7 +378,7 @@ Public Class AdiabaticCalculator
 	Public Sub New()
 		' Load the relevant lookup table for estimated annual operating hours.
 		Dim path As String = PathUtil.LocateFile("AdiaHours.txt")
-		HoursLookup = New LookupTable(path)
+		HoursLookup = New LookupTables.LookupTable(path)
 	End Sub
 
 	''' <summary>
@@ -749,7 +749,7 @@ Public Class AdiabaticCalculator
 					Else
 						' Decimal points in the formula are swapped for the culture separator
 						' before it is appended to the culture-formatted price.
-						Evaluator.Expression = [option].Price.ToString() & " " & [option].Formula.Replace(".", My.Application.Culture.NumberFormat.NumberDecimalSeparator)
+						Evaluator.Expression = [option].Price.ToString() & " " & [option].Formula.Replace(".", Global.My.Application.Culture.NumberFormat.NumberDecimalSeparator)
 						Return CDbl(Evaluator.Result)
 					End If
 				End If
@@ -781,11 +781,11 @@ Public Class AdiabaticCalculator
 	End Class
 
 	Public Class NozzleSelector
-		Protected LookupTable As LookupTable
+		Protected LookupTable As LookupTables.LookupTable
 		Public Sub New()
 			' Load the relevant lookup table for nozzle selection.
 			Dim path As String = PathUtil.LocateFile("AdiaNozzle.txt")
-			LookupTable = New LookupTable(path)
+			LookupTable = New LookupTables.LookupTable(path)
 		End Sub
 		Dim _RequiredFlowRate As Double = 0
 		Public Property NozzleId As String
@@ -851,12 +851,12 @@ Public Class AdiabaticCalculator
 	End Class
 
 	Public Class PumpSelector
-		Protected LookupTable As LookupTable
+		Protected LookupTable As LookupTables.LookupTable
 
 		Public Sub New()
 			' Load the relevant lookup table for Pump selection.
 			Dim path As String = PathUtil.LocateFile("AdiaPump.txt")
-			LookupTable = New LookupTable(path)
+			LookupTable = New LookupTables.LookupTable(path)
 
 			' Set before any Update runs. The loop in Update indexes RowKeys by the current PumpId
 			' to move on to the next pump.

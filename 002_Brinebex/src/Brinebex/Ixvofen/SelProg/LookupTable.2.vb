@@ -51,7 +51,7 @@ Namespace Brinebex.Ixvofen.SelProg
                     If Not IO.File.Exists(path) Then
                         ' Falls back to the DataPath application setting when the name does not
                         ' exist as given.
-                        path = IO.Path.Combine(My.Settings.Item("DataPath"), filename)
+                        path = IO.Path.Combine(Global.My.Settings.Item("DataPath"), filename)
                     End If
                     entry = New CacheEntry(path)
                     _Hashtable.Add(key, entry)

@@ -25,22 +25,22 @@ Public Class FormUtil
             state = String.Format("{0};{1};{2};{3}", form.Name, form.RestoreBounds.Location.ToString, form.RestoreBounds.Size.ToString, form.WindowState)
         End If
 
-        If Not My.Settings.FormStates Is Nothing Then
-            For n As Integer = 0 To My.Settings.FormStates.Count - 1
+        If Not Global.My.Settings.FormStates Is Nothing Then
+            For n As Integer = 0 To Global.My.Settings.FormStates.Count - 1
                 ' The ";" after the name stops "Main" from matching "MainForm".
-                If My.Settings.FormStates(n).StartsWith(form.Name + ";") Then
-                    My.Settings.FormStates(n) = state
+                If Global.My.Settings.FormStates(n).StartsWith(form.Name + ";") Then
+                    Global.My.Settings.FormStates(n) = state
                     Exit Sub
                 End If
             Next
         End If
 
         ' The collection is created on the first save.
-        If My.Settings.FormStates Is Nothing Then
-            My.Settings.FormStates = New Specialized.StringCollection()
+        If Global.My.Settings.FormStates Is Nothing Then
+            Global.My.Settings.FormStates = New Specialized.StringCollection()
         End If
 
-        My.Settings.FormStates.Add(state)
+        Global.My.Settings.FormStates.Add(state)
     End Sub
 
 
@@ -53,8 +53,8 @@ Public Class FormUtil
     ''' </summary>
     Public Shared Sub LoadFormState(ByVal form As Form)
         Dim l As String = String.Empty
-        If Not My.Settings.FormStates Is Nothing Then
-            For Each s As String In My.Settings.FormStates
+        If Not Global.My.Settings.FormStates Is Nothing Then
+            For Each s As String In Global.My.Settings.FormStates
                 If s.StartsWith(form.Name + ";") Then
                     l = s
                 End If
