@@ -48,7 +48,7 @@ Public Class DataManager
             Selector.ProductType = "cool"
             Selector.GetInfo("")
             _DataPath = Selector.Parameters("DataPath")
-            Runtime.InteropServices.Marshal.ReleaseComObject(Selector)
+            If Runtime.InteropServices.Marshal.IsComObject(Selector) Then Runtime.InteropServices.Marshal.ReleaseComObject(Selector)
 
 
         Catch ex As Exception

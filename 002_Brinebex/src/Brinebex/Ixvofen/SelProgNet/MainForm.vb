@@ -165,7 +165,7 @@ Imports DRADEVOProductSelector
                 ' The log file name and results must be read before the COM object is released.
                 ' After ReleaseComObject the selector cannot be used.
                 Dim LogFilename As String = selector.Parameters("LogfileName").ToString
-                Marshal.ReleaseComObject(selector)
+                If Marshal.IsComObject(selector) Then Marshal.ReleaseComObject(selector)
                 DiagnosticsForm.LoadLogfile(LogFilename)
                 If ViewDiagnostics.Checked Then DiagnosticsForm.Show()
 
