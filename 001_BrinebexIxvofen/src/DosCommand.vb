@@ -89,8 +89,8 @@ Public Class DosCommand
 
             hasExited = p.HasExited
 
-            If Not t1.Join(DefaultTimeout) Then t1.Abort()
-            If Not t2.Join(DefaultTimeout) Then t2.Abort()
+            If psi.RedirectStandardError AndAlso Not t1.Join(DefaultTimeout) Then t1.Abort()
+            If psi.RedirectStandardOutput AndAlso Not t2.Join(DefaultTimeout) Then t2.Abort()
 
             If p.HasExited Then
                 retVal = p.ExitCode

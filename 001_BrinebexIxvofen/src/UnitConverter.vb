@@ -251,7 +251,8 @@ Public NotInheritable Class UnitConverter
       Dim sb As New System.Text.StringBuilder()
       sb.AppendLine("<UnitConverter>")
       For Each cat As UnitCategory In Me.Categories
-        sb.Append(cat.ToString(format))
+        sb.AppendLine(New XElement("Category", New XAttribute("name", cat.Name), From u In cat.AllUnits
+                                   Select New XElement("Unit", New XAttribute("name", u.Name), New XAttribute("symbol", u.Symbol))).ToString)
       Next
       sb.AppendLine("</UnitConverter>")
       Return sb.ToString

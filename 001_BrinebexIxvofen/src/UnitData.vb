@@ -48,12 +48,12 @@ Public Class UnitData
     ByVal increments As String, ByVal decimals As String, _
     Optional ByVal formatString As String = "", Optional ByVal unitSystem As String = "", _
     Optional ByVal customized As Boolean = False)
-      ' Empty limits mean unbounded, here Double.MinValue/MaxValue rather than the Decimal range
-      ' used by None and the property defaults. Other limits parse with the invariant culture, so
-      ' "0.5" works in any locale, and non-numeric text throws FormatException.
+      ' Empty limits mean unbounded, the Decimal range used by None and the property defaults.
+      ' Other limits parse with the invariant culture, so "0.5" works in any locale, and
+      ' non-numeric text throws FormatException.
       Me.New(name, symbol, toBaseFormula, fromBaseFormula, _
-      If(minValue = "", Double.MinValue, Double.Parse(minValue, Globalization.CultureInfo.InvariantCulture)), _
-      If(maxValue = "", Double.MaxValue, Double.Parse(maxValue, Globalization.CultureInfo.InvariantCulture)), _
+      If(minValue = "", CDbl(Decimal.MinValue), Double.Parse(minValue, Globalization.CultureInfo.InvariantCulture)), _
+      If(maxValue = "", CDbl(Decimal.MaxValue), Double.Parse(maxValue, Globalization.CultureInfo.InvariantCulture)), _
       increments, decimals, formatString, unitSystem, customized)
     End Sub
 
