@@ -23,7 +23,13 @@ Public Class PathUtil
         ' the compacted text always fits.
         Dim shorten As New StringBuilder(length + 1)
         ' The Boolean result is not checked; if nothing is written, an empty string is returned.
-        PathCompactPathEx(shorten, path, length, 0)
+        Try
+            PathCompactPathEx(shorten, path, length, 0)
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            ' Without shlwapi.dll (Mono): the root and the file name with "..." between.
+            If path.Length < length Then Return path
+            Return IO.Path.Combine(IO.Path.GetPathRoot(path) & "...", IO.Path.GetFileName(path))
+        End Try
         Return shorten.ToString
 
     End Function
@@ -58,14 +64,14 @@ Public Class PathUtil
         Dim path As String
 
         ' Search current directory
-        path = System.IO.Path.Combine(".", filename)
+        path = FirstMatch(".", filename)
         ' "." is the process's current directory, which can differ from the application folder.
         If (System.IO.File.Exists(path)) Then
             ' GetFullPath turns the relative match into an absolute path.
             Return System.IO.Path.GetFullPath(path)
         Else
             ' Search <current directory>\Data
-            path = System.IO.Path.Combine(System.IO.Path.Combine(".", "Data"), filename)
+            path = FirstMatch(System.IO.Path.Combine(".", "Data"), filename)
             If (System.IO.File.Exists(path)) Then
                 Return System.IO.Path.GetFullPath(path)
             Else
@@ -73,14 +79,13 @@ Public Class PathUtil
                 ' Search application directory
                 Dim appPath As String = IO.Path.GetDirectoryName( _
                                         Assembly.GetExecutingAssembly.Location)
-                path = System.IO.Path.Combine(appPath, filename)
+                path = FirstMatch(appPath, filename)
                 If (System.IO.File.Exists(path)) Then
                     Return System.IO.Path.GetFullPath(path)
                 Else
 
                     ' Search <application directory>\Data
-                    path = System.IO.Path.Combine( _
-                            System.IO.Path.Combine(appPath, "Data"), filename)
+                    path = FirstMatch(System.IO.Path.Combine(appPath, "Data"), filename)
                     If (System.IO.File.Exists(path)) Then
                         Return System.IO.Path.GetFullPath(path)
 
@@ -92,7 +97,7 @@ Public Class PathUtil
                         ' bare filename and so searches the current directory again.
                         For Each singlePath As String In pathArray
                             ' Trim allows spaces around the semicolons.
-                            path = System.IO.Path.Combine(singlePath.Trim, filename)
+                            path = FirstMatch(singlePath.Trim, filename)
                             If System.IO.File.Exists(path) Then
                                 Return System.IO.Path.GetFullPath(path)
                             End If
@@ -104,6 +109,23 @@ Public Class PathUtil
 
         ' No Luck
         Return String.Empty
+    End Function
+
+    ''' <summary>
+    ''' folder combined with filename. A folder starting with ~ is under the application folder,
+    ''' one ending in \* takes in every folder below it, and * or ? in filename match the first
+    ''' file in name order; where none matches, the plain combination is returned.
+    ''' </summary>
+    Private Shared Function FirstMatch(ByVal folder As String, ByVal filename As String) As String
+        If folder.StartsWith("~") Then folder = IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & folder.Substring(1)
+        Dim subFolders As Boolean = folder.EndsWith("*")
+        If subFolders Then folder = folder.TrimEnd("*"c).TrimEnd("\"c, "/"c)
+        If (subFolders OrElse filename.IndexOfAny("*?".ToCharArray) >= 0) AndAlso IO.Directory.Exists(folder) Then
+            Dim found() As String = IO.Directory.GetFiles(folder, filename, If(subFolders, IO.SearchOption.AllDirectories, IO.SearchOption.TopDirectoryOnly))
+            Array.Sort(found)
+            If found.Length > 0 Then Return found(0)
+        End If
+        Return System.IO.Path.Combine(folder, filename)
     End Function
 
 End Class
