@@ -34,6 +34,15 @@ Namespace My
                 Me("TranslatorDataPath") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("localhost")> _
+        Public ReadOnly Property DatamaxPrinterServer() As String
+            Get
+                Return CType(Me("DatamaxPrinterServer"), String)
+            End Get
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _

@@ -45,8 +45,9 @@ Public Class Datamax
             fs.Write(Encoding.ASCII.GetBytes(load), 0, load.Length)
         End Using
 
-        ' Sent with -o l so lpr passes the bitmap bytes through unchanged.
-        PrintFile(dplFilename, True, "10.222.130.77")
+        ' Sent with -o l so lpr passes the bitmap bytes through unchanged, to the printer server
+        ' the library setting names (this machine unless configured).
+        PrintFile(dplFilename, True, My.Settings.DatamaxPrinterServer)
     End Sub
 
     ''' <summary>Removes comments, blank lines, and format characters.</summary>
