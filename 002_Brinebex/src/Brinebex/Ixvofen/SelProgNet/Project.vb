@@ -154,12 +154,12 @@ Public Class Project
         Else
             If Not IO.File.Exists(filename) Then Throw New ArgumentException("File not found: " & filename, "filename")
             Dim fs = IO.File.Open(filename, IO.FileMode.Open, IO.FileAccess.Read)
-            ' Try gzip first. A plain XML file throws InvalidDataException, and it is then
-            ' reloaded from the path uncompressed.
+            ' Try gzip first. A plain XML file throws InvalidDataException (an IOException under
+            ' Mono), and it is then reloaded from the path uncompressed.
             Using gzipStream = New System.IO.Compression.GZipStream(fs, IO.Compression.CompressionMode.Decompress)
                 Try
                     _Xml.Load(gzipStream)
-                Catch ex As IO.InvalidDataException
+                Catch ex As IO.IOException
                     'Try to load uncompressed with old code
                     fs.Close()
                     _Xml.Load(filename)
