@@ -117,7 +117,7 @@ Public Class PathUtil
     ''' file in name order; where none matches, the plain combination is returned.
     ''' </summary>
     Private Shared Function FirstMatch(ByVal folder As String, ByVal filename As String) As String
-        If folder.StartsWith("~") Then folder = IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly.Location) & folder.Substring(1)
+        If folder.StartsWith("~") Then folder = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("\"c, "/"c) & folder.Substring(1)
         Dim subFolders As Boolean = folder.EndsWith("*")
         If subFolders Then folder = folder.TrimEnd("*"c).TrimEnd("\"c, "/"c)
         If (subFolders OrElse filename.IndexOfAny("*?".ToCharArray) >= 0) AndAlso IO.Directory.Exists(folder) Then
