@@ -15,69 +15,69 @@ Namespace DRADEVOProductSelector
             Public Decimals As Integer
         End Class
 
-        Private Shared Function Text(ByVal name As String, ByVal shortDesc As String) As Field
+        Private Shared Function TextField(ByVal name As String, ByVal shortDesc As String) As Field
             Return New Field With {.Name = name, .ShortDesc = shortDesc}
         End Function
 
-        Private Shared Function Number(ByVal name As String, ByVal shortDesc As String, ByVal decimals As Integer, Optional ByVal unitCategory As String = Nothing) As Field
+        Private Shared Function NumberField(ByVal name As String, ByVal shortDesc As String, ByVal decimals As Integer, Optional ByVal unitCategory As String = Nothing) As Field
             Return New Field With {.Name = name, .IsNumber = True, .ShortDesc = shortDesc, .Decimals = decimals, .UnitCategory = unitCategory}
         End Function
 
         ''' <summary>The fields of each product type's rows, in their order; id comes first.</summary>
         Private Shared Function FieldsOf(ByVal type As String) As List(Of Field)
-            Dim fields As New List(Of Field) From {Text("id", "Id"), Text("model", "Model"), Text("range", "Range"),
-                Number("capacity", "Capacity ({0})", 2, "Duty")}
-            Dim fans As Field() = {Number("fans", "Fans", 0), Number("airvolume", "Air volume ({0})", 2, "AirFlow"),
-                Number("fanpower", "Fan power ({0})", 2, "ElectricPower"), Number("current", "Current (A)", 1), Number("maxcurrent", "Max. current (A)", 1)}
-            Dim size As Field() = {Number("length", "Length ({0})", 0, "Dimension"), Number("width", "Width ({0})", 0, "Dimension"),
-                Number("height", "Height ({0})", 0, "Dimension"), Number("weight", "Weight (kg)", 0)}
-            Dim fluid As Field() = {Text("fluid", "Fluid"), Number("percentage", "Mix ({0})", 0, "Percentage"),
-                Number("fluidin", "Fluid in ({0})", 1, "Temperature"), Number("fluidout", "Fluid out ({0})", 1, "Temperature"),
-                Number("flowrate", "Flow rate ({0})", 3, "FlowRate"), Number("fluidpd", "Fluid pressure drop ({0})", 1, "FluidPressureDrop")}
-            Dim coils As Field() = {Number("coilsperunit", "Coils", 0), Number("coilwidth", "Coil width ({0})", 0, "Dimension"), Number("coillength", "Coil length ({0})", 0, "Dimension")}
+            Dim fields As New List(Of Field) From {TextField("id", "Id"), TextField("model", "Model"), TextField("range", "Range"),
+                NumberField("capacity", "Capacity ({0})", 2, "Duty")}
+            Dim fans As Field() = {NumberField("fans", "Fans", 0), NumberField("airvolume", "Air volume ({0})", 2, "AirFlow"),
+                NumberField("fanpower", "Fan power ({0})", 2, "ElectricPower"), NumberField("current", "Current (A)", 1), NumberField("maxcurrent", "Max. current (A)", 1)}
+            Dim size As Field() = {NumberField("length", "Length ({0})", 0, "Dimension"), NumberField("width", "Width ({0})", 0, "Dimension"),
+                NumberField("height", "Height ({0})", 0, "Dimension"), NumberField("weight", "Weight (kg)", 0)}
+            Dim fluid As Field() = {TextField("fluid", "Fluid"), NumberField("percentage", "Mix ({0})", 0, "Percentage"),
+                NumberField("fluidin", "Fluid in ({0})", 1, "Temperature"), NumberField("fluidout", "Fluid out ({0})", 1, "Temperature"),
+                NumberField("flowrate", "Flow rate ({0})", 3, "FlowRate"), NumberField("fluidpd", "Fluid pressure drop ({0})", 1, "FluidPressureDrop")}
+            Dim coils As Field() = {NumberField("coilsperunit", "Coils", 0), NumberField("coilwidth", "Coil width ({0})", 0, "Dimension"), NumberField("coillength", "Coil length ({0})", 0, "Dimension")}
             Select Case type
                 Case "cool"
-                    fields.AddRange({Number("td", "TD needed ({0})", 1, "TemperatureDifference"), Number("surplus", "Surplus ({0})", 0, "Percentage"),
-                        Number("evaptemp", "Evaporating ({0})", 1, "Temperature"), Number("airon", "Air on ({0})", 1, "Temperature"),
-                        Number("airoff", "Air off ({0})", 1, "Temperature"), Text("refrigerant", "Refrigerant")})
+                    fields.AddRange({NumberField("td", "TD needed ({0})", 1, "TemperatureDifference"), NumberField("surplus", "Surplus ({0})", 0, "Percentage"),
+                        NumberField("evaptemp", "Evaporating ({0})", 1, "Temperature"), NumberField("airon", "Air on ({0})", 1, "Temperature"),
+                        NumberField("airoff", "Air off ({0})", 1, "Temperature"), TextField("refrigerant", "Refrigerant")})
                     fields.AddRange(fans)
-                    fields.AddRange({Number("noise", "Noise ({0})", 0, "Noise"), Number("surface", "Surface ({0})", 1, "Area")})
+                    fields.AddRange({NumberField("noise", "Noise ({0})", 0, "Noise"), NumberField("surface", "Surface ({0})", 1, "Area")})
                     fields.AddRange(size)
-                    fields.AddRange({Text("connin", "Inlet"), Text("connout", "Outlet")})
+                    fields.AddRange({TextField("connin", "Inlet"), TextField("connout", "Outlet")})
                 Case "cond"
-                    fields.AddRange({Number("td", "TD needed ({0})", 1, "TemperatureDifference"), Number("surplus", "Surplus ({0})", 0, "Percentage"),
-                        Number("ambient", "Ambient ({0})", 1, "Temperature"), Number("condtemp", "Condensing ({0})", 1, "Temperature"),
-                        Number("hotgastemp", "Hot gas ({0})", 1, "Temperature"), Text("refrigerant", "Refrigerant")})
+                    fields.AddRange({NumberField("td", "TD needed ({0})", 1, "TemperatureDifference"), NumberField("surplus", "Surplus ({0})", 0, "Percentage"),
+                        NumberField("ambient", "Ambient ({0})", 1, "Temperature"), NumberField("condtemp", "Condensing ({0})", 1, "Temperature"),
+                        NumberField("hotgastemp", "Hot gas ({0})", 1, "Temperature"), TextField("refrigerant", "Refrigerant")})
                     fields.AddRange(fans)
-                    fields.AddRange({Number("energyrating", "Energy rating", 1), Number("footprint", "Footprint ({0})", 2, "Area"),
-                        Number("noise", "Noise ({0})", 0, "Noise"), Number("soundpower", "Sound power ({0})", 0, "Noise")})
+                    fields.AddRange({NumberField("energyrating", "Energy rating", 1), NumberField("footprint", "Footprint ({0})", 2, "Area"),
+                        NumberField("noise", "Noise ({0})", 0, "Noise"), NumberField("soundpower", "Sound power ({0})", 0, "Noise")})
                     fields.AddRange(coils)
                     fields.AddRange(size)
-                    fields.AddRange({Text("connin", "Inlet"), Text("connout", "Outlet")})
+                    fields.AddRange({TextField("connin", "Inlet"), TextField("connout", "Outlet")})
                 Case "dryc"
-                    fields.AddRange({Number("duty", "Duty ({0})", 2, "Duty"), Number("surplus", "Surplus ({0})", 0, "Percentage"),
-                        Number("maxambient", "Max. ambient ({0})", 1, "Temperature"), Number("airon", "Air on ({0})", 1, "Temperature"),
-                        Number("airoff", "Air off ({0})", 1, "Temperature")})
+                    fields.AddRange({NumberField("duty", "Duty ({0})", 2, "Duty"), NumberField("surplus", "Surplus ({0})", 0, "Percentage"),
+                        NumberField("maxambient", "Max. ambient ({0})", 1, "Temperature"), NumberField("airon", "Air on ({0})", 1, "Temperature"),
+                        NumberField("airoff", "Air off ({0})", 1, "Temperature")})
                     fields.AddRange(fluid)
                     fields.AddRange(fans)
-                    fields.AddRange({Number("energyrating", "Energy rating", 1), Number("footprint", "Footprint ({0})", 2, "Area"),
-                        Number("noise", "Noise ({0})", 0, "Noise"), Number("soundpower", "Sound power ({0})", 0, "Noise"),
-                        Number("sections", "Sections", 0), Number("sectionspercoil", "Sections a coil", 0), Number("circuits", "Circuits", 0),
-                        Text("circuiting", "Circuiting"), Text("conntype", "Connection"), Text("connsize", "Connection size")})
+                    fields.AddRange({NumberField("energyrating", "Energy rating", 1), NumberField("footprint", "Footprint ({0})", 2, "Area"),
+                        NumberField("noise", "Noise ({0})", 0, "Noise"), NumberField("soundpower", "Sound power ({0})", 0, "Noise"),
+                        NumberField("sections", "Sections", 0), NumberField("sectionspercoil", "Sections a coil", 0), NumberField("circuits", "Circuits", 0),
+                        TextField("circuiting", "Circuiting"), TextField("conntype", "Connection"), TextField("connsize", "Connection size")})
                     fields.AddRange(coils)
                     fields.AddRange(size)
                 Case "glyc"
-                    fields.AddRange({Number("duty", "Duty ({0})", 2, "Duty"), Number("surplus", "Surplus ({0})", 0, "Percentage"),
-                        Number("airon", "Air on ({0})", 1, "Temperature"), Number("airoff", "Air off ({0})", 1, "Temperature")})
+                    fields.AddRange({NumberField("duty", "Duty ({0})", 2, "Duty"), NumberField("surplus", "Surplus ({0})", 0, "Percentage"),
+                        NumberField("airon", "Air on ({0})", 1, "Temperature"), NumberField("airoff", "Air off ({0})", 1, "Temperature")})
                     fields.AddRange(fluid)
                     fields.AddRange(fans)
-                    fields.AddRange({Number("noise", "Noise ({0})", 0, "Noise"), Number("circuits", "Circuits", 0),
-                        Text("connsize", "Connection size"), Number("surface", "Surface ({0})", 1, "Area")})
+                    fields.AddRange({NumberField("noise", "Noise ({0})", 0, "Noise"), NumberField("circuits", "Circuits", 0),
+                        TextField("connsize", "Connection size"), NumberField("surface", "Surface ({0})", 1, "Area")})
                     fields.AddRange(size)
             End Select
-            fields.AddRange({Text("part", "Part"), Number("price", "Price", 0)})
-            If type = "cond" OrElse type = "dryc" Then fields.Add(Number("priceincopt", "Price with options", 0))
-            fields.AddRange({Number("visible", "Visible", 0), Text("best", "Best")})
+            fields.AddRange({TextField("part", "Part"), NumberField("price", "Price", 0)})
+            If type = "cond" OrElse type = "dryc" Then fields.Add(NumberField("priceincopt", "Price with options", 0))
+            fields.AddRange({NumberField("visible", "Visible", 0), TextField("best", "Best")})
             Return fields
         End Function
 

@@ -89,6 +89,7 @@ Namespace DRADEVOProductSelector
                         reason = String.Format("noise {0:0} dB(A) above {1:0} dB(A)", row.Number("noise"), c.NoiseLimit)
                     End If
                     If reason = "" Then
+                        If row.Number("surplus") > 50 Then row.Notes.Add(String.Format(CultureInfo.InvariantCulture, "Capacity {0:0} % above the duty.", row.Number("surplus")))
                         Log(3, String.Format("{0}: capacity {1:0.00} kW, fits", model, row.Number("capacity")))
                         rows.Add(row)
                     Else
@@ -336,6 +337,7 @@ Namespace DRADEVOProductSelector
             row("airon") = c.EvapTemp + c.TD
             row("airoff") = c.EvapTemp + c.TD - gross / (AirHeat * Math.Max(0.01, row.Number("airvolume")))
             row("refrigerant") = ReqText("Refrigerant")
+            If c.NetDuty Then row.Notes.Add(String.Format(CultureInfo.InvariantCulture, "Net capacity: {0:0.00} kW of fan heat deducted.", fanHeat))
             If tdNeeded > c.TD + ReqNumber("TDTolMax") Then Return String.Format("needs TD {0:0.0} K, above {1:0.0} K", tdNeeded, c.TD + ReqNumber("TDTolMax"))
             If tdNeeded < c.TD - ReqNumber("TDTolMin") Then Return String.Format("needs TD {0:0.0} K, below {1:0.0} K", tdNeeded, c.TD - ReqNumber("TDTolMin"))
             Return ""
@@ -360,7 +362,10 @@ Namespace DRADEVOProductSelector
             row("hotgastemp") = c.HotGasTemp
             row("refrigerant") = ReqText("Refrigerant")
             row("energyrating") = row.Number("capacity") / Math.Max(0.01, row.Number("fanpower"))
-            If c.SubcoolingFactor < 1 Then row("part") = model & "-" & If(ReqText("SubCoolingOption") = "", "SC", ReqText("SubCoolingOption"))
+            If c.SubcoolingFactor < 1 Then
+                row("part") = model & "-" & If(ReqText("SubCoolingOption") = "", "SC", ReqText("SubCoolingOption"))
+                row.Notes.Add("With a subcooling section; the capacity is for condensing only.")
+            End If
             Dim reason As String = AirflowReason(range)
             If reason <> "" Then Return reason
             If tdNeeded > c.TD + ReqNumber("TDTolMax") Then Return String.Format("needs TD {0:0.0} K, above {1:0.0} K", tdNeeded, c.TD + ReqNumber("TDTolMax"))
@@ -384,6 +389,7 @@ Namespace DRADEVOProductSelector
             If Boolean.TryParse(Convert.ToString(Parameters("AutoRecalcDuty"), CultureInfo.InvariantCulture), autoRecalc) AndAlso autoRecalc Then
                 duty = capacity
                 fluidOut = c.FluidIn - capacity / (c.FlowRate * c.Fluid.HeatPerFlow)
+                row.Notes.Add(String.Format(CultureInfo.InvariantCulture, "Duty recalculated at the flow rate: {0:0.00} kW, fluid out {1:0.0} °C.", duty, fluidOut))
             End If
             row("capacity") = capacity
             row("duty") = duty
