@@ -128,18 +128,18 @@ Public Class DataManager
 
                 ' The name and title attributes are required. If either is missing, a
                 ' NullReferenceException leaves this method.
-                Dim Item As New DataManager.Option(Node.Attributes.Item("name").Value)
+                Dim Item As New DataManager.Option(Node.Attributes("name").Value)
 
-                Item.Title = Translation.Translator.Default.Translate(Node.Attributes.Item("title").Value)
+                Item.Title = Translation.Translator.Default.Translate(Node.Attributes("title").Value)
 
                 Try
                     ' The price is parsed with the invariant culture first, so "12.5" gives 12.5.
                     ' If that fails, it is retried in the current culture with dots turned into
                     ' commas. A missing or unparseable listprice gives 0.
-                    Item.Price = Double.Parse(Node.Attributes.Item("listprice").Value, Globalization.CultureInfo.InvariantCulture)
+                    Item.Price = Double.Parse(Node.Attributes("listprice").Value, Globalization.CultureInfo.InvariantCulture)
                 Catch ex As Exception
                     Try
-                        Item.Price = Double.Parse(Node.Attributes.Item("listprice").Value.Replace(".", ","))
+                        Item.Price = Double.Parse(Node.Attributes("listprice").Value.Replace(".", ","))
                     Catch ex2 As Exception
                         Item.Price = 0
                     End Try
@@ -203,9 +203,9 @@ Public Class DataManager
 
             For Each Node As Xml.XmlNode In Document.SelectNodes(String.Format("//Option[@type='{0}']", productType))
 
-                If Node.Attributes.Item("group") IsNot Nothing Then
+                If Node.Attributes("group") IsNot Nothing Then
 
-                    Dim GroupName As String = Node.Attributes.Item("group").Value
+                    Dim GroupName As String = Node.Attributes("group").Value
 
                     If Not Result.ContainsKey(GroupName) Then
                         Result.Add(GroupName, Translation.Translator.Default.Translate(GroupName))

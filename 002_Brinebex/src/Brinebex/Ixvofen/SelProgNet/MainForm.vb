@@ -208,22 +208,22 @@ Imports DRADEVOProductSelector
             Else
                 ' Set the data types according to the schema. Not done automatically
                 For Each FieldNode As System.Xml.XmlNode In SchemaDoc.SelectNodes("//schema/field")
-                    Dim Column As DataColumn = ResultSet.Tables("row").Columns(FieldNode.Attributes.Item("name").Value)
+                    Dim Column As DataColumn = ResultSet.Tables("row").Columns(FieldNode.Attributes("name").Value)
                     If Column IsNot Nothing Then
-                        If FieldNode.Attributes.Item("data-type").Value = "number" Then Column.DataType = GetType(Double)
-                        If FieldNode.Attributes.Item("unitcategory") IsNot Nothing Then
-                            Column.ExtendedProperties.Item("UnitCategory") = FieldNode.Attributes.Item("unitcategory").Value
+                        If FieldNode.Attributes("data-type").Value = "number" Then Column.DataType = GetType(Double)
+                        If FieldNode.Attributes("unitcategory") IsNot Nothing Then
+                            Column.ExtendedProperties.Item("UnitCategory") = FieldNode.Attributes("unitcategory").Value
                         End If
-                        Column.Caption = FieldNode.Attributes.Item("shortdesc").Value
+                        Column.Caption = FieldNode.Attributes("shortdesc").Value
                     End If
 
-                    Column = ResultSet.Tables("requirements").Columns(FieldNode.Attributes.Item("name").Value)
+                    Column = ResultSet.Tables("requirements").Columns(FieldNode.Attributes("name").Value)
                     If Column IsNot Nothing Then
-                        If FieldNode.Attributes.Item("data-type").Value = "number" Then Column.DataType = GetType(Double)
-                        If FieldNode.Attributes.Item("unitcategory") IsNot Nothing Then
-                            Column.ExtendedProperties.Item("UnitCategory") = FieldNode.Attributes.Item("unitcategory").Value
+                        If FieldNode.Attributes("data-type").Value = "number" Then Column.DataType = GetType(Double)
+                        If FieldNode.Attributes("unitcategory") IsNot Nothing Then
+                            Column.ExtendedProperties.Item("UnitCategory") = FieldNode.Attributes("unitcategory").Value
                         End If
-                        Column.Caption = FieldNode.Attributes.Item("shortdesc").Value
+                        Column.Caption = FieldNode.Attributes("shortdesc").Value
                     End If
                 Next
 

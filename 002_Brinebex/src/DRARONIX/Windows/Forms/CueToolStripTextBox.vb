@@ -22,6 +22,11 @@ Namespace DRARONIX.Windows.Forms
             End Set
         End Property
 
+        ' The tool strip lays the box out at its set width.
+        Public Overrides Function GetPreferredSize(ByVal constrainingSize As Size) As Size
+            Return Size
+        End Function
+
         Private Sub TextBox_Paint(ByVal sender As Object, ByVal e As PaintEventArgs)
             If TextBox.Text = "" AndAlso Not TextBox.Focused Then
                 TextRenderer.DrawText(e.Graphics, _CueText, TextBox.Font, TextBox.ClientRectangle, SystemColors.GrayText, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter)
