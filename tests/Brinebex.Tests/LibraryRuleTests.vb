@@ -1,6 +1,7 @@
 Imports Brinebex.Ixvofen
 
 ''' <summary>Rules and error paths of the library.</summary>
+<Collection("Library")>
 Public Class LibraryRuleTests
 
     <Fact>

@@ -6,7 +6,10 @@ Imports Brinebex.Ixvofen.Printing
 Imports Brinebex.Ixvofen.Translation
 Imports Brinebex.Ixvofen.Utility
 
+' One collection with LibraryRuleTests: its tests run one at a time, so PATH and LPR_SPOOL are
+' not set while another of them starts a process.
 ''' <summary>One test per library job (L1-L10 of JOBS.md), through the library's own code.</summary>
+<Collection("Library")>
 Public Class LibraryTests
 
     Private Shared Function NewTempFolder() As String
