@@ -431,7 +431,8 @@ Partial Public Class ValueWithUnits
                 For index As Integer = 0 To ComboBox1.Items.Count - 1
                     If ComboBox1.Items(index).ToString = newUnit Then ComboBox1.SelectedIndex = index : Exit For
                 Next
-                DomainUpDown1.SelectedItem = ComboBox1.SelectedItem
+                ' Mono's DomainUpDown throws for an item it doesn't hold (its list is filled after the combo box's).
+                If DomainUpDown1.Items.Contains(ComboBox1.SelectedItem) Then DomainUpDown1.SelectedItem = ComboBox1.SelectedItem
                 ChangeDisplayValue()
                 OnDisplayUnitChanged()
                 Return
