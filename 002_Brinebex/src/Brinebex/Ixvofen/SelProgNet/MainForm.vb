@@ -402,6 +402,9 @@ Imports DRADEVOProductSelector
             Else
                 BindingSource1.DataSource = ResultsDataset.Tables("row")
             End If
+            ' Bound again so that Mono's grid maps the new columns to the new table.
+            ResultsGrid.DataSource = Nothing
+            ResultsGrid.DataSource = BindingSource1
 
             ' Only rows whose Visible field equals 1 are listed.
             BindingSource1.Filter = "Visible = 1"
