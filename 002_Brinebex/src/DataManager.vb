@@ -400,6 +400,11 @@ Public Class DataManager
             End Get
         End Property
 
+        ' Mono's grid combo box cells show the value itself rather than its DisplayMember.
+        Public Overrides Function ToString() As String
+            Return Me.Text
+        End Function
+
         Public Sub New(ByVal name As String)
             Me.Name = name
             Me.Title = name
