@@ -79,6 +79,11 @@ Public Class AdiabaticPropertiesForm
                 WbTemp.SuppressEvents = True
                 WbTemp.BaseValue = wb
                 WbTemp.SuppressEvents = False
+            Catch ex As ArgumentOutOfRangeException
+                ' ASHRAE checks its inputs, e.g. an RH over 100, which the up-down would swallow:
+                ' the message is shown and the humidity goes back to that of the wet bulb.
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                RHPercent.BaseValue = ASHRAE.RH(DbTemp.BaseValue, WbTemp.BaseValue, ASHRAE.AltitudeToPressure(Altitude))
             Finally
                 Cursor = Cursors.Default
                 Me.Enabled = True
@@ -100,6 +105,10 @@ Public Class AdiabaticPropertiesForm
                 RHPercent.SuppressEvents = True
                 RHPercent.BaseValue = rh
                 RHPercent.SuppressEvents = False
+            Catch ex As ArgumentOutOfRangeException
+                ' E.g. a wet bulb above the dry bulb: shown, and the wet bulb of the humidity restored.
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                WbTemp.BaseValue = ASHRAE.WetBulb(DbTemp.BaseValue, RHPercent.BaseValue, ASHRAE.AltitudeToPressure(Altitude))
             Finally
                 Cursor = Cursors.Default
                 Me.Enabled = True

@@ -476,9 +476,12 @@ Partial Public Class MainForm
 
   Private Sub ToolBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolBarToolStripMenuItem.Click
     ToolBarToolStripMenuItem.Checked = Not ToolBarToolStripMenuItem.Checked
+    ToolStrip1.Visible = ToolBarToolStripMenuItem.Checked
   End Sub
 
   Private Sub StatusBarToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StatusBarToolStripMenuItem.Click
+    StatusBarToolStripMenuItem.Checked = Not StatusBarToolStripMenuItem.Checked
+    StatusStrip.Visible = StatusBarToolStripMenuItem.Checked
   End Sub
 
   Private Sub ToggleFoldersVisible()

@@ -131,6 +131,11 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub DiscountsToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountsToolStripMenuItem.Click
+        ' Without discount sets (no Discounts.xml, or none in it) there is nothing to choose.
+        If DiscountManager.DiscountSets.Count = 0 Then
+            MsgBox(Translate("NoDiscountSets"), MsgBoxStyle.Information, AppTitle)
+            Return
+        End If
         ' Translate only reaches forms that are open, so this dialog is translated just before it
         ' is shown.
         TranslateControl(DiscountsForm)

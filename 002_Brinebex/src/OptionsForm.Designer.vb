@@ -694,7 +694,6 @@ Partial Class OptionsForm
         'LanguageList
         '
         Me.LanguageList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.LanguageList.FormattingEnabled = True
         Me.LanguageList.Location = New System.Drawing.Point(164, 105)
         Me.LanguageList.Margin = New System.Windows.Forms.Padding(4)
         Me.LanguageList.Name = "LanguageList"

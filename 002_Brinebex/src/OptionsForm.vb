@@ -203,11 +203,15 @@ Public Class OptionsForm
             Dim currentCulture As CultureInfo = CultureInfo.CurrentCulture
             LanguageList.Items.Add(New TextValuePair(currentCulture.NativeName, currentCulture.Name))
         End If
-        ' Try the exact current culture first, then its parent (e.g. "de" for "de-DE"), then fall
-        ' back to the first entry, so an item is always selected.
+        ' Try the exact current culture first, then its parent (e.g. "de" for "de-DE"), then the
+        ' language the translator fell back to ("en" for a culture without a file, such as the
+        ' invariant one), then the first entry, so an item is always selected.
         ListUtil.ScrollToValue(LanguageList, CultureInfo.CurrentCulture.Name)
         If LanguageList.SelectedIndex = -1 Then
             ListUtil.ScrollToValue(LanguageList, CultureInfo.CurrentCulture.Parent.Name)
+        End If
+        If LanguageList.SelectedIndex = -1 Then
+            ListUtil.ScrollToValue(LanguageList, Translator.Default.Culture.Name)
         End If
         If LanguageList.SelectedIndex = -1 Then
             LanguageList.SelectedIndex = 0

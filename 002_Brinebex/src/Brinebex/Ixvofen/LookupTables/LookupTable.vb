@@ -502,7 +502,11 @@ Public Class LookupTable
             If linedata(0).StartsWith("[") Then
                 'new page header; create new page(s)
                 PageKeys.Add(DoubleOrString(StripBrackets(linedata(0))))
-                ReDim Preserve _Values(PageKeys.Count - 1, UBound(_Values, 2), UBound(_Values, 3))
+                ' ReDim Preserve can change only the last dimension, so the cells are copied into a
+                ' larger array; the page is the first index, so each cell keeps its place.
+                Dim grown(PageKeys.Count - 1, UBound(_Values, 2), UBound(_Values, 3)) As Object
+                Array.Copy(_Values, grown, _Values.Length)
+                _Values = grown
             Else
                 ' Row keys must keep ascending through the whole file, or Add throws.
                 RowKeys.Add(DoubleOrString(linedata(0)))

@@ -522,6 +522,8 @@ Public Class AdiabaticCalculator
 			NozzleRows = NozzleRowsEnh
 			Return Calculate()
 		End If
+		' Without a nozzle there is nothing to pump to, so the calculation fails here.
+		If Not success Then Return False
 
 		Try
 			success = False

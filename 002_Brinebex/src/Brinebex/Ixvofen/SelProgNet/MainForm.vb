@@ -117,7 +117,7 @@ Imports DRADEVOProductSelector
                 DryCPercent.BaseValue = 100
                 DryCPercent.Visible = False
                 Dim SpecialFluid As New Brinebex.Ixvofen.SelProg.SpecialFluid
-                Log(Nothing, SpecialFluid.ToString("All"))
+                Log(Nothing, SpecialFluid.ToString())
             ElseIf FluidSelectedValue.ToLower = "water" Then
                 DryCPercent.BaseValue = 0
                 DryCPercent.Visible = False
@@ -147,7 +147,7 @@ Imports DRADEVOProductSelector
                 GlyCPercent.BaseValue = 100
                 GlyCPercent.Visible = False
                 Dim SpecialFluid As New Brinebex.Ixvofen.SelProg.SpecialFluid
-                Log(Nothing, SpecialFluid.ToString("All"))
+                Log(Nothing, SpecialFluid.ToString())
             ElseIf GlyCFluidList.SelectedIndex = 3 Then
                 GlyCPercent.BaseValue = 0
                 GlyCPercent.Visible = False
