@@ -124,11 +124,11 @@ Partial Class DiagnosticsForm
         '
         'XPathQuery
         '
-        Me.XPathQuery.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.XPathQuery.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.XPathQuery.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.XPathQuery.Name = "XPathQuery"
         Me.XPathQuery.Size = New System.Drawing.Size(23, 24)
-        Me.XPathQuery.Text = "ToolStripButton1"
+        Me.XPathQuery.Text = "Query"
         '
         'TabControl1
         '
