@@ -97,6 +97,14 @@ Namespace My
         End Property
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("SoftwareUpdateUrls.xml")> _
+        Public ReadOnly Property UpdaterSourceUrl() As Global.System.String
+            Get
+                Return CType(Me("UpdaterSourceUrl"), Global.System.String)
+            End Get
+        End Property
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("")> _
         Public ReadOnly Property GroupLogo() As Global.System.String
             Get

@@ -14,7 +14,12 @@ Namespace Brinebex.Ixvofen
 
 #Region " Private Constants "
 
-    Public Const UPDATER_SOURCE_URL As String = "http://updateserver.example/Software/SoftwareUpdateUrls.xml"
+    ' The UpdaterSourceUrl setting; a relative one is taken from the program folder.
+    Public Shared ReadOnly Property UpdaterSourceUrl() As String
+      Get
+        Return New Uri(New Uri(Global.My.Application.Info.DirectoryPath & "/"), Global.My.Settings.UpdaterSourceUrl).AbsoluteUri
+      End Get
+    End Property
 
 #End Region
 
@@ -148,7 +153,7 @@ Namespace Brinebex.Ixvofen
       Try
         Dim settings As New XmlReaderSettings()
         settings.DtdProcessing = DtdProcessing.Ignore
-        Using reader As XmlReader = XmlReader.Create(UPDATER_SOURCE_URL, settings)
+        Using reader As XmlReader = XmlReader.Create(UpdaterSourceUrl, settings)
           updaterDoc.Load(reader)
         End Using
         Dim nodeXPath As String = String.Format("//Url[@userType='{0}']", UserType.ToString())
@@ -171,7 +176,7 @@ Namespace Brinebex.Ixvofen
     Public Function GetUserType(Optional ByVal userName As String = "") As UserType
       Dim currentType As UserType = Brinebex.Ixvofen.UserType.External
 
-      If IsAvailable("updateserver.example") = False Then
+      If IsAvailable(New Uri(UpdaterSourceUrl).Host) = False Then
         Return currentType
       End If
 
@@ -247,7 +252,7 @@ Namespace Brinebex.Ixvofen
             ' update was found
             Logger.Debug("CheckForUpdates: update available...")
 
-          Case &HE0000011
+          Case &HE0000011, &H11 ' on Linux only the low byte of the exit code arrives
             ' no update was available
             Logger.Debug("CheckForUpdates: no update available.")
             MessageBox.Show("Your software is up to date", "Check For Updates", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -305,7 +310,7 @@ Namespace Brinebex.Ixvofen
             _UpdateAvailable = True
             Logger.Debug("CheckForUpdatesSilent: update available...")
 
-          Case &HE0000011
+          Case &HE0000011, &H11 ' on Linux only the low byte of the exit code arrives
             ' no update was available
             _UpdateAvailable = False
             Logger.Debug("CheckForUpdatesSilent: no update available.")
