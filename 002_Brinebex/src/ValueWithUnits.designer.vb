@@ -49,7 +49,7 @@ Partial Class ValueWithUnits
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(80, 22)
         Me.NumericUpDown1.TabIndex = 0
-        Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         '
         'TextBox1
         '

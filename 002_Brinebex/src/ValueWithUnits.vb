@@ -395,7 +395,8 @@ Partial Public Class ValueWithUnits
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
+        ' Mono's DomainUpDown throws for an item it doesn't hold (LoadUnitData fills it after the combo box).
+        If Me.DomainUpDown1.Items.Contains(Me.ComboBox1.SelectedItem) Then Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
         If Me.ComboBox1.SelectedItem IsNot Nothing Then
             Try
                 Me.LinkLabel1.Text = Me.ComboBox1.SelectedItem.Symbol
@@ -431,7 +432,7 @@ Partial Public Class ValueWithUnits
                 For index As Integer = 0 To ComboBox1.Items.Count - 1
                     If ComboBox1.Items(index).ToString = newUnit Then ComboBox1.SelectedIndex = index : Exit For
                 Next
-                ' Mono's DomainUpDown throws for an item it doesn't hold (its list is filled after the combo box's).
+                ' Mono's DomainUpDown throws for an item it doesn't hold.
                 If DomainUpDown1.Items.Contains(ComboBox1.SelectedItem) Then DomainUpDown1.SelectedItem = ComboBox1.SelectedItem
                 ChangeDisplayValue()
                 OnDisplayUnitChanged()
