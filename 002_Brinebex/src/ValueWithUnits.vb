@@ -432,8 +432,7 @@ Partial Public Class ValueWithUnits
                 For index As Integer = 0 To ComboBox1.Items.Count - 1
                     If ComboBox1.Items(index).ToString = newUnit Then ComboBox1.SelectedIndex = index : Exit For
                 Next
-                ' Mono's DomainUpDown throws for an item it doesn't hold.
-                If DomainUpDown1.Items.Contains(ComboBox1.SelectedItem) Then DomainUpDown1.SelectedItem = ComboBox1.SelectedItem
+                DomainUpDown1.SelectedItem = ComboBox1.SelectedItem
                 ChangeDisplayValue()
                 OnDisplayUnitChanged()
                 Return
