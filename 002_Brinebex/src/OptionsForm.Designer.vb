@@ -324,7 +324,7 @@ Partial Class OptionsForm
         Me.TDTolPlusCond.Name = "TDTolPlusCond"
         Me.TDTolPlusCond.Size = New System.Drawing.Size(57, 22)
         Me.TDTolPlusCond.TabIndex = 3
-        Me.TDTolPlusCond.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TDTolPlusCond.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.TDTolPlusCond, "This tolerance affects condenser selection only.")
         Me.TDTolPlusCond.Value = New Decimal(New Integer() {5, 0, 0, 65536})
         '
@@ -338,7 +338,7 @@ Partial Class OptionsForm
         Me.TDTolMinusCond.ReadOnly = True
         Me.TDTolMinusCond.Size = New System.Drawing.Size(57, 22)
         Me.TDTolMinusCond.TabIndex = 2
-        Me.TDTolMinusCond.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TDTolMinusCond.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.TDTolMinusCond, "This tolerance affects condenser selection only.")
         Me.TDTolMinusCond.Visible = False
         '
@@ -402,7 +402,7 @@ Partial Class OptionsForm
         Me.MaxSpareTubes.Name = "MaxSpareTubes"
         Me.MaxSpareTubes.Size = New System.Drawing.Size(57, 22)
         Me.MaxSpareTubes.TabIndex = 8
-        Me.MaxSpareTubes.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.MaxSpareTubes.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.MaxSpareTubes.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
         'Label6
@@ -442,7 +442,7 @@ Partial Class OptionsForm
         Me.NoiseTolPlus.Name = "NoiseTolPlus"
         Me.NoiseTolPlus.Size = New System.Drawing.Size(57, 22)
         Me.NoiseTolPlus.TabIndex = 7
-        Me.NoiseTolPlus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NoiseTolPlus.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.NoiseTolPlus.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
         'NoiseTolMinus
@@ -452,7 +452,7 @@ Partial Class OptionsForm
         Me.NoiseTolMinus.Name = "NoiseTolMinus"
         Me.NoiseTolMinus.Size = New System.Drawing.Size(57, 22)
         Me.NoiseTolMinus.TabIndex = 6
-        Me.NoiseTolMinus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.NoiseTolMinus.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.NoiseTolMinus.Value = New Decimal(New Integer() {99, 0, 0, 0})
         '
         'AmbientTolPlus
@@ -464,7 +464,7 @@ Partial Class OptionsForm
         Me.AmbientTolPlus.Name = "AmbientTolPlus"
         Me.AmbientTolPlus.Size = New System.Drawing.Size(57, 22)
         Me.AmbientTolPlus.TabIndex = 5
-        Me.AmbientTolPlus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.AmbientTolPlus.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.AmbientTolPlus, "This tolerance affects dry cooler selection only.")
         Me.AmbientTolPlus.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
@@ -477,7 +477,7 @@ Partial Class OptionsForm
         Me.AmbientTolMinus.Name = "AmbientTolMinus"
         Me.AmbientTolMinus.Size = New System.Drawing.Size(57, 22)
         Me.AmbientTolMinus.TabIndex = 4
-        Me.AmbientTolMinus.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.AmbientTolMinus.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.AmbientTolMinus, "This tolerance affects dry cooler selection only.")
         Me.AmbientTolMinus.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
@@ -520,7 +520,7 @@ Partial Class OptionsForm
         Me.TdTolPlusCool.Name = "TdTolPlusCool"
         Me.TdTolPlusCool.Size = New System.Drawing.Size(57, 22)
         Me.TdTolPlusCool.TabIndex = 1
-        Me.TdTolPlusCool.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TdTolPlusCool.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.TdTolPlusCool, "This tolerance affects cooler selection only.")
         Me.TdTolPlusCool.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
@@ -533,7 +533,7 @@ Partial Class OptionsForm
         Me.TdTolMinusCool.Name = "TdTolMinusCool"
         Me.TdTolMinusCool.Size = New System.Drawing.Size(57, 22)
         Me.TdTolMinusCool.TabIndex = 0
-        Me.TdTolMinusCool.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.TdTolMinusCool.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.TdTolMinusCool, "This tolerance affects cooler selection only.")
         Me.TdTolMinusCool.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
@@ -602,7 +602,7 @@ Partial Class OptionsForm
         Me.DrycSelectionSpeed.Name = "DrycSelectionSpeed"
         Me.DrycSelectionSpeed.Size = New System.Drawing.Size(68, 22)
         Me.DrycSelectionSpeed.TabIndex = 6
-        Me.DrycSelectionSpeed.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.DrycSelectionSpeed.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.ToolTip1.SetToolTip(Me.DrycSelectionSpeed, "1 = slow, but will consider all options; 9 = fast, but may exclude some valid opt" & _
         "ions.")
         Me.DrycSelectionSpeed.Value = New Decimal(New Integer() {7, 0, 0, 0})
@@ -646,7 +646,7 @@ Partial Class OptionsForm
         Me.LogLevel.Name = "LogLevel"
         Me.LogLevel.Size = New System.Drawing.Size(68, 22)
         Me.LogLevel.TabIndex = 8
-        Me.LogLevel.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.LogLevel.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.LogLevel.Value = New Decimal(New Integer() {1, 0, 0, -2147483648})
         '
         'LogLevelLabel
@@ -668,7 +668,7 @@ Partial Class OptionsForm
         Me.MaxSelections.Name = "MaxSelections"
         Me.MaxSelections.Size = New System.Drawing.Size(68, 22)
         Me.MaxSelections.TabIndex = 5
-        Me.MaxSelections.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.MaxSelections.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
         Me.MaxSelections.Value = New Decimal(New Integer() {10000, 0, 0, 0})
         '
         'MaxSelectionsLabel

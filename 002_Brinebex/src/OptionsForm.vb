@@ -230,7 +230,9 @@ Public Class OptionsForm
             ' boxes and the range list are not saved here.
             For Each ctrl As Control In tab.Controls
                 If TypeOf (ctrl) Is CheckBox OrElse TypeOf (ctrl) Is ComboBox Then
-                    options.Add(String.Format("{0}={1}", ctrl.Name, ctrl.Text))
+                    ' A check box keeps its state as True or False (LoadOptions reads anything but
+                    ' "False" as checked), a combo box its text.
+                    options.Add(String.Format("{0}={1}", ctrl.Name, If(TypeOf (ctrl) Is CheckBox, CType(ctrl, CheckBox).Checked.ToString(), ctrl.Text)))
                 End If
                 If TypeOf (ctrl) Is NumericUpDown Then
                     Dim nud As NumericUpDown = CType(ctrl, NumericUpDown)
@@ -261,6 +263,8 @@ Public Class OptionsForm
                             ' Decimal.Parse throws on malformed text, and setting Value outside
                             ' Minimum..Maximum throws.
                             nud.Value = Decimal.Parse(values(1), CultureInfo.InvariantCulture)
+                        ElseIf TypeOf (ctrl(0)) Is CheckBox Then
+                            CType(ctrl(0), CheckBox).Checked = (values(1) <> "False")
                         Else
                             ctrl(0).Text = values(1)
                         End If
