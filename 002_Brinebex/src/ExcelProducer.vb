@@ -66,7 +66,7 @@ Public Class ExcelProducer
             sw.Close()
         End Using
         'open excel
-        System.Diagnostics.Process.Start(xmlfile)
+        ReportViewer.Open(xmlfile)
     End Sub
 
     ''' <summary>
@@ -204,7 +204,7 @@ Public Class ExcelProducer
             sw.Close()
         End Using
         'open excel
-        System.Diagnostics.Process.Start(xmlfile)
+        ReportViewer.Open(xmlfile)
     End Sub
 
     ''' <summary>
@@ -248,7 +248,7 @@ Public Class ExcelProducer
             sw.Close()
         End Using
         'open excel
-        System.Diagnostics.Process.Start(xmlfile)
+        ReportViewer.Open(xmlfile)
     End Sub
 
     ''' <summary>

@@ -91,6 +91,9 @@ Public Class PdfProducer
     Public Sub New(ByVal grid As DataGridView)
         Me._Grid = grid
     End Sub
+    Shared Sub New()
+        PdfSharp.Fonts.GlobalFontSettings.FontResolver = New ReportFontResolver
+    End Sub
     ''' <summary>
     ''' Dispatch is by object identity, so only the exact grid instances held by MainForm select a
     ''' report, and any other grid produces nothing. Any exception ends in one message box, and the
@@ -146,7 +149,7 @@ Public Class PdfProducer
         pdf.Save(filename)
 
         ' ...and start a viewer.
-        System.Diagnostics.Process.Start(filename)
+        ReportViewer.Open(filename)
 
     End Sub
 
@@ -197,7 +200,7 @@ Public Class PdfProducer
         Next
         Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
         pdf.Save(filename)
-        System.Diagnostics.Process.Start(filename)
+        ReportViewer.Open(filename)
     End Sub
 
     ''' <summary>
@@ -231,11 +234,35 @@ Public Class PdfProducer
     ''' </summary>
     Private Sub SetDefaultPageSize(ByRef doc As Document)
         If Not RegionInfo.CurrentRegion.IsMetric Then
-            doc.DefaultPageSetup.PageFormat = PageFormat.Letter
-            doc.DefaultPageSetup.PageWidth = "8.5in"
-            doc.DefaultPageSetup.PageHeight = "11in"
+            PageSetupOf(doc).PageFormat = PageFormat.Letter
+            PageSetupOf(doc).PageWidth = "8.5in"
+            PageSetupOf(doc).PageHeight = "11in"
         End If
     End Sub
+
+    ''' <summary>
+    ''' MigraDoc 6 freezes the shared DefaultPageSetup, so a report sets up the page of its document's
+    ''' first section instead, made here from a copy of the default (A4 portrait).
+    ''' </summary>
+    Private Shared Function PageSetupOf(ByVal doc As Document) As PageSetup
+        If doc.Sections.Count = 0 Then doc.AddSection().PageSetup = doc.DefaultPageSetup.Clone()
+        Return doc.Sections(0).PageSetup
+    End Function
+
+    ''' <summary>
+    ''' MigraDoc 6 takes PageWidth and PageHeight as the page as printed, while this code sets them
+    ''' for the upright sheet and turns it with Orientation, so a landscape page gets them swapped.
+    ''' </summary>
+    Private Shared Function RendererOf(ByVal doc As Document) As DocumentRenderer
+        With PageSetupOf(doc)
+            If .Orientation = Orientation.Landscape Then
+                Dim width As Unit = .PageWidth
+                .PageWidth = .PageHeight
+                .PageHeight = width
+            End If
+        End With
+        Return New DocumentRenderer(doc)
+    End Function
 
     ''' <summary>
     ''' Returns the divisor that turns a grid column's pixel width into a table width in points, so
@@ -266,14 +293,14 @@ Public Class PdfProducer
         SetDefaultPageSize(mig)
         ' In landscape the page height is the horizontal extent, because PageWidth and PageHeight
         ' describe the sheet in portrait.
-        If mig.DefaultPageSetup.Orientation = Orientation.Portrait Then
-            maxViewWidth = mig.DefaultPageSetup.PageWidth.Inch
+        If PageSetupOf(mig).Orientation = Orientation.Portrait Then
+            maxViewWidth = PageSetupOf(mig).PageWidth.Inch
         Else
-            maxViewWidth = mig.DefaultPageSetup.PageHeight.Inch
+            maxViewWidth = PageSetupOf(mig).PageHeight.Inch
         End If
 
-        maxViewWidth -= mig.DefaultPageSetup.LeftMargin.Inch
-        maxViewWidth -= mig.DefaultPageSetup.RightMargin.Inch
+        maxViewWidth -= PageSetupOf(mig).LeftMargin.Inch
+        maxViewWidth -= PageSetupOf(mig).RightMargin.Inch
 
         Dim scalingfactor As Double = viewWidth / maxViewWidth
         ' 72 / pixInch converts pixels to points. Dividing by it here lets callers divide pixel
@@ -291,20 +318,20 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Portrait
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Portrait
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' Top and bottom margins are assigned twice; the later 25mm and 15mm values are the ones
         ' in effect.
-        mig.DefaultPageSetup.TopMargin = "25mm"
-        mig.DefaultPageSetup.BottomMargin = "15mm"
+        PageSetupOf(mig).TopMargin = "25mm"
+        PageSetupOf(mig).BottomMargin = "15mm"
         ' Must run after orientation and margins are set and before GetScalingFactor, so that
         ' table widths are computed for the final page size.
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         ' The group logo sits in the primary header, so it repeats on every page. It is 3.6cm wide
         ' with its aspect ratio kept, and right-aligned except in the 'k' layout.
         If My.Settings.GroupLogo <> "" Then
@@ -615,14 +642,14 @@ Public Class PdfProducer
             Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -657,17 +684,17 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Portrait
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Portrait
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' As in the specification report, the later 25mm and 15mm margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "25mm"
-        mig.DefaultPageSetup.BottomMargin = "15mm"
+        PageSetupOf(mig).TopMargin = "25mm"
+        PageSetupOf(mig).BottomMargin = "15mm"
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -859,14 +886,14 @@ Public Class PdfProducer
             pdf.Save(filename)
 
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -879,17 +906,17 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Landscape
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Landscape
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' The later 20mm top and bottom margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "20mm"
-        mig.DefaultPageSetup.BottomMargin = "20mm"
+        PageSetupOf(mig).TopMargin = "20mm"
+        PageSetupOf(mig).BottomMargin = "20mm"
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -947,7 +974,7 @@ Public Class PdfProducer
         table.Format.Font.Name = "Arial Unicode MS"
         table.Format.Font.Size = 10
         Dim width As Unit
-        With mig.DefaultPageSetup
+        With PageSetupOf(mig)
             ' The requirements block spans the printable landscape width in three equal columns;
             ' PageHeight is the horizontal extent in landscape. For A4: 297 - 25 - 10 = 262 mm, so
             ' each column is about 87.3 mm.
@@ -1384,7 +1411,7 @@ Public Class PdfProducer
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
         Dim outline As PdfOutline = pdf.Outlines.Add("Results", page, True, PdfOutlineStyle.Bold, XColors.Blue)
 
-        Dim renderer As New DocumentRenderer(mig)
+        Dim renderer As DocumentRenderer = RendererOf(mig)
         renderer.PrepareDocument()
         Dim pageCount As Integer = renderer.FormattedDocument.PageCount
         For idx As Integer = 0 To pageCount - 1
@@ -1407,14 +1434,14 @@ Public Class PdfProducer
             pdf.Save(filename)
 
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
 
@@ -1439,7 +1466,7 @@ Public Class PdfProducer
             filename = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
     End Sub
     ''' <summary>
@@ -1466,14 +1493,14 @@ Public Class PdfProducer
             Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -1487,14 +1514,14 @@ Public Class PdfProducer
         mig = New Document()
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = orientation
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = orientation
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' The later 20mm top and bottom margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "20 mm"
-        mig.DefaultPageSetup.BottomMargin = "20 mm"
+        PageSetupOf(mig).TopMargin = "20 mm"
+        PageSetupOf(mig).BottomMargin = "20 mm"
         SetDefaultPageSize(mig)
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
@@ -1503,7 +1530,7 @@ Public Class PdfProducer
         ' they run.
         Me._Grid = grid
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -1705,7 +1732,7 @@ Public Class PdfProducer
         Dim outline As PdfOutline = pdf.Outlines.Add(headerText, page, True, PdfOutlineStyle.Bold, XColors.Blue)
 
 
-        Dim renderer As New DocumentRenderer(mig)
+        Dim renderer As DocumentRenderer = RendererOf(mig)
         Try
             ' A grid without columns gets one table column here so the document can still be laid
             ' out. A layout error is shown in a message box and processing continues.
@@ -1756,7 +1783,7 @@ Public Class PdfProducer
         table.Format.Font.Name = "Arial Unicode MS"
         table.Format.Font.Size = 10
         Dim width As Unit
-        With mig.DefaultPageSetup
+        With PageSetupOf(mig)
             ' PageHeight is the horizontal extent in landscape. The printable width is split into
             ' three equal columns, about 87.3 mm each on A4.
             width = .PageHeight
