@@ -395,7 +395,8 @@ Partial Public Class ValueWithUnits
     End Sub
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
-        Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
+        ' Mono's DomainUpDown throws for an item it doesn't hold (LoadUnitData fills it after the combo box).
+        If Me.DomainUpDown1.Items.Contains(Me.ComboBox1.SelectedItem) Then Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
         If Me.ComboBox1.SelectedItem IsNot Nothing Then
             Try
                 Me.LinkLabel1.Text = Me.ComboBox1.SelectedItem.Symbol
