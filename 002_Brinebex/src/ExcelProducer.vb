@@ -129,7 +129,7 @@ Public Class ExcelProducer
             For iCol As Integer = 0 To Grid.Columns.Count - 1
                 If Grid.Columns(colIndexes(iCol)).Visible Then
                     sw.WriteLine("                <ss:Cell>")
-                    sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Grid.Columns(colIndexes(iCol)).HeaderText))
+                    sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(Grid.Columns(colIndexes(iCol)).HeaderText)))
                     sw.WriteLine("                </ss:Cell>")
                 End If
             Next
@@ -169,7 +169,7 @@ Public Class ExcelProducer
                         ElseIf Double.TryParse(txt, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, y) Then
                             sw.WriteLine(String.Format("                   <ss:Data ss:Type=""Number"">{0}</ss:Data>", txt))
                         Else
-                            sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", txt))
+                            sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(txt)))
                         End If
                         sw.WriteLine("                </ss:Cell>")
                     End If
@@ -186,7 +186,7 @@ Public Class ExcelProducer
                 For Each s As String In MainForm.Notes.Lines
                     sw.WriteLine("            <ss:Row>")
                     sw.WriteLine("                <ss:Cell>")
-                    sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", s))
+                    sw.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(s)))
                     sw.WriteLine("                </ss:Cell>")
                     sw.WriteLine("            </ss:Row>")
                 Next
@@ -282,7 +282,7 @@ Public Class ExcelProducer
         For iCol As Integer = 0 To grid.Columns.Count - 1
             If grid.Columns(colIndexes(iCol)).Visible Then
                 stream.WriteLine("                <ss:Cell>")
-                stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", grid.Columns(colIndexes(iCol)).HeaderText))
+                stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(grid.Columns(colIndexes(iCol)).HeaderText)))
                 stream.WriteLine("                </ss:Cell>")
             End If
         Next
@@ -314,7 +314,7 @@ Public Class ExcelProducer
                     ElseIf Double.TryParse(cellContent, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, y) Then
                         stream.WriteLine(String.Format("                   <ss:Data ss:Type=""Number"">{0}</ss:Data>", cellContent))
                     Else
-                        stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", cellContent))
+                        stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(cellContent)))
                     End If
                     stream.WriteLine("                </ss:Cell>")
                 End If
@@ -329,7 +329,7 @@ Public Class ExcelProducer
             For Each s As String In MainForm.Notes.Lines
                 stream.WriteLine("            <ss:Row>")
                 stream.WriteLine("                <ss:Cell>")
-                stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", s))
+                stream.WriteLine(String.Format("                   <ss:Data ss:Type=""String"">{0}</ss:Data>", Security.SecurityElement.Escape(s)))
                 stream.WriteLine("                </ss:Cell>")
                 stream.WriteLine("            </ss:Row>")
             Next

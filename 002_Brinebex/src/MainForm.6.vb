@@ -70,7 +70,8 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Copies the grid on the shown tab: tab 1 is results and tab 2 is specification. Other tabs
     ''' copy nothing. The specification grid is always copied whole, the results grid only when
-    ''' chosen. The copy mode is set first because GetClipboardContent reads it.
+    ''' chosen. The copy mode is set first because GetClipboardContent reads it. With no cell to copy
+    ''' the clipboard is left as it was.
     ''' </summary>
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
         If CopyOptions.ShowDialog() = DialogResult.OK Then
@@ -81,7 +82,7 @@ Partial Public Class MainForm
                 Else
                     Me.ResultsGrid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithoutHeaderText
                 End If
-                System.Windows.Forms.Clipboard.SetDataObject(Me.ResultsGrid.GetClipboardContent())
+                If Me.ResultsGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetDataObject(Me.ResultsGrid.GetClipboardContent())
 
             ElseIf (Me.TabControl1.SelectedIndex = 2) Then
                 Me.SpecificationGrid.SelectAll()
@@ -90,7 +91,7 @@ Partial Public Class MainForm
                 Else
                     Me.SpecificationGrid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithoutHeaderText
                 End If
-                System.Windows.Forms.Clipboard.SetDataObject(Me.SpecificationGrid.GetClipboardContent())
+                If Me.SpecificationGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetDataObject(Me.SpecificationGrid.GetClipboardContent())
             End If
         End If
     End Sub

@@ -67,7 +67,7 @@ Public Class PdfProducer
     End Enum
     ''' <summary>
     ''' Only the first letter of the LayoutFormat setting counts, and Option Compare Text makes the
-    ''' match case-insensitive. "k" and "o" pick their layouts and every other letter falls to the
+    ''' match case-insensitive. "l" and "o" pick their layouts and every other letter falls to the
     ''' Case Else layout.
     ''' </summary>
     Public ReadOnly Property Layoutformat As LayoutFormats
@@ -76,7 +76,7 @@ Public Class PdfProducer
             If format = "" Then format = "Lantabex"
             format = format.Substring(0, 1).ToLowerInvariant
             Select Case format
-                Case "k"
+                Case "l"
                     Return LayoutFormats.Lantabex
                 Case "o"
                     Return LayoutFormats.Oem
@@ -333,7 +333,7 @@ Public Class PdfProducer
 
         Dim sec As Section = mig.LastSection
         ' The group logo sits in the primary header, so it repeats on every page. It is 3.6cm wide
-        ' with its aspect ratio kept, and right-aligned except in the 'k' layout.
+        ' with its aspect ratio kept, and right-aligned except in the Lantabex layout.
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -358,7 +358,7 @@ Public Class PdfProducer
         Dim detailFormat As ParagraphAlignment = ParagraphAlignment.Left
 
         Dim para As Paragraph
-        ' In the 'k' layout the customer block goes right-aligned into the header and repeats on
+        ' In the Lantabex layout the customer block goes right-aligned into the header and repeats on
         ' every page. Otherwise it is a body paragraph on the first page only.
         If Me.Layoutformat = LayoutFormats.Lantabex Then
             detailFormat = ParagraphAlignment.Right
@@ -474,7 +474,7 @@ Public Class PdfProducer
 
         End If
 
-        ' The company logo goes into the footer only outside the 'k' layout. The 'k' layout prints
+        ' The company logo goes into the footer only outside the Lantabex layout. The Lantabex layout prints
         ' the company suffix line instead.
         If My.Settings.CompanyLogo <> "" Then
             If Me.Layoutformat <> LayoutFormats.Lantabex Then
@@ -489,7 +489,7 @@ Public Class PdfProducer
             End If
 
         End If
-        ' The footer text is right-aligned, or left-aligned in the 'k' layout. It holds the
+        ' The footer text is right-aligned, or left-aligned in the Lantabex layout. It holds the
         ' company name, the optional suffix, a blank line, then CompanyLine1 and CompanyLine2.
         para = sec.Footers.Primary.AddParagraph()
         para.Format.Alignment = ParagraphAlignment.Right
@@ -1556,7 +1556,7 @@ Public Class PdfProducer
         Dim detailFormat As ParagraphAlignment = ParagraphAlignment.Left
 
 
-        ' Both branches put the customer block into the header; only the 'k' layout right-aligns
+        ' Both branches put the customer block into the header; only the Lantabex layout right-aligns
         ' it.
         If Me.Layoutformat = LayoutFormats.Lantabex Then
             detailFormat = ParagraphAlignment.Right
