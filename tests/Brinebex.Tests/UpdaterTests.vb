@@ -1,7 +1,7 @@
 Imports Brinebex.Ixvofen
 
-' AppUpdater runs the stand-in updater (stubs/Updater) beside the program; its INI file names a
-' feed file written here.
+' AppUpdater runs the stand-in updater (stubs/Updater) beside the program (xunit.runner.json turns
+' shadow copies off); its INI file names a feed file written here.
 Public Class UpdaterTests
 
   Private ReadOnly Updater As New AppUpdater()
@@ -9,8 +9,6 @@ Public Class UpdaterTests
   Private ReadOnly Log As New NLog.Targets.MemoryTarget()
 
   Public Sub New()
-    ' xunit runs the program from a shadow copy; the stand-in goes beside that copy.
-    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BrinebexUpdater.exe"), Updater.UpdaterProgramName, True)
     File.WriteAllText(Updater.IniFile, "URL=" & Feed)
     NLog.Config.SimpleConfigurator.ConfigureForTargetLogging(Log, NLog.LogLevel.Debug)
   End Sub

@@ -1,0 +1,48 @@
+Imports System.Windows.Forms
+
+<Collection("Program")>
+Public Class MainFormTests
+
+    <Fact>
+    Public Sub StartShowsTheProductPanelsAndMenus()
+        Dim form As MainForm = MainFormHost.Window()
+        Assert.True(form.CoolSelect.Visible AndAlso form.CondSelect.Visible AndAlso form.DryCSelect.Visible AndAlso form.GlyCSelect.Visible)
+        Assert.Equal({"&File", "&Edit", "&View", "&Tools", "&Help"}, form.MenuStrip.Items.Cast(Of ToolStripItem)().Where(Function(i) i.Available).Select(Function(i) i.Text).ToArray())
+        Assert.Contains("New Project", form.Text)
+    End Sub
+
+    Private Shared Function SelectModels(ByVal button As ToolStripButton, ByVal duty As ValueWithUnits, ByVal baseDuty As Double) As String()
+        Dim form As MainForm = MainFormHost.Window()
+        MainFormHost.Answering(Sub()
+                                   button.PerformClick()
+                                   duty.BaseValue = baseDuty
+                                   form.SelectButton.PerformClick()
+                               End Sub)
+        Return form.ResultsGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("model").Value)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub EachProductTypeSelectsModelsFromTheInputs()
+        Dim form As MainForm = MainFormHost.Window()
+        Dim small As String() = SelectModels(form.CoolSelect, form.CoolDuty, 2)
+        Dim large As String() = SelectModels(form.CoolSelect, form.CoolDuty, 5)
+        Assert.NotEmpty(small)
+        Assert.NotEqual(small, large)
+        Assert.NotEmpty(SelectModels(form.CondSelect, form.CondDuty, 100))
+        Assert.NotEmpty(SelectModels(form.DryCSelect, form.DryCDuty, 500))
+        Assert.NotEmpty(SelectModels(form.GlyCSelect, form.GlyCDuty, 5))
+        Assert.Empty(MainFormHost.Captions)
+    End Sub
+
+    <Fact>
+    Public Sub CondenserTDOutOfRangeGivesAMessageAndNoSelection()
+        Dim form As MainForm = MainFormHost.Window()
+        SelectModels(form.CondSelect, form.CondDuty, 100)
+        form.CondTD.BaseValue = 30
+        Dim models As String() = SelectModels(form.CondSelect, form.CondDuty, 100)
+        form.CondTD.BaseValue = 15
+        Assert.Single(MainFormHost.Captions)
+        Assert.Empty(models)
+    End Sub
+
+End Class
