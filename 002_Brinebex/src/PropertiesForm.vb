@@ -7,6 +7,7 @@ Public Class PropertiesForm
             .Description = ProjectDescription.Text
             .Customer.Name = CustomerName.Text
             .Engineer.Name = EngineersName.Text
+            .Engineer.EmailAddress = EngineersEmail.Text
             .Customer.Address = AddressBox.Text
             .Customer.Contact.EmailAddress = CustomersEmail.Text
         End With
