@@ -36,7 +36,8 @@ Namespace Brinebex.Ixvofen
     Public Shared Function GetCommandLineArgument(ByVal index As Integer) As String
       Dim counter As Integer = -1
       For Each param As String In Global.My.Application.CommandLineArgs
-        If param.StartsWith("/") OrElse param.StartsWith("-") Then
+        ' An absolute path starts with "/" too on Linux: an existing file is an argument, not a switch.
+        If (param.StartsWith("/") AndAlso Not IO.File.Exists(param)) OrElse param.StartsWith("-") Then
           Continue For
         Else
           counter += 1
