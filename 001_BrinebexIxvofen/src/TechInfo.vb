@@ -22,7 +22,8 @@ Public Class TechInfo
         sb.AppendLine("DirectoryPath: " & My.Application.Info.DirectoryPath)
         sb.AppendLine("LoadedAssemblies: ")
         For Each a As Reflection.Assembly In My.Application.Info.LoadedAssemblies
-            sb.AppendLine(a.FullName & ": " & a.CodeBase)
+            ' An assembly made at run time (e.g. by the XML serializer) has no code base.
+            sb.AppendLine(a.FullName & ": " & If(a.IsDynamic, "(dynamic)", a.CodeBase))
         Next
         sb.AppendLine()
         sb.AppendLine("ENVIRONMENT INFORMATION")
