@@ -72,4 +72,11 @@ Public Class LibraryRuleTests
         Assert.True(File.Exists(Path.ChangeExtension(bmp, ".dpl")))
     End Sub
 
+    <Fact>
+    Public Sub TechInfoListsRunTimeAssemblies()
+        Dim dynamicAssembly = Reflection.Emit.AssemblyBuilder.DefineDynamicAssembly(New Reflection.AssemblyName("MadeAtRunTime"), Reflection.Emit.AssemblyBuilderAccess.Run)
+        dynamicAssembly.DefineDynamicModule("MadeAtRunTime")
+        Assert.Contains("MadeAtRunTime, Version=0.0.0.0, Culture=neutral, PublicKeyToken=null: (dynamic)", TechInfo.ToString())
+    End Sub
+
 End Class
