@@ -45,7 +45,8 @@ Public Class CustomizeGrid
             End If
         Next
 
-        GridUtil.SaveGridState(Grid, MainForm.ProductType)
+        ' The engine gives the next results the template's columns, so a layout kept for these columns is dropped.
+        GridUtil.ResetGridState(Grid, MainForm.ProductType)
 
         ' This writes the edited rows back to the same template file.
         Xml.Save(Template)

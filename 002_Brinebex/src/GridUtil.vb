@@ -78,6 +78,8 @@ Public Class GridUtil
         If Not String.IsNullOrEmpty(currentState) Then
             Try
                 Dim state() As String = currentState.Split(";")
+                ' A layout kept for another set of columns (the template changed) doesn't fit this grid.
+                If state.Length - 1 <> grid.Columns.Count Then Exit Sub
 
                 For n As Integer = 1 To state.Length - 1
                     Dim columnState() As String = state(n).Split(",")

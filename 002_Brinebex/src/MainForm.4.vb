@@ -457,6 +457,8 @@ Partial Public Class MainForm
     'flag to indicate if system units or actual units are to be shown in spec sheet
 
     Private Sub SpecificationGrid_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles SpecificationGrid.ColumnHeaderMouseClick
+        ' Mono's grid raises no CellContentClick for a header, so a click on the units header cycles here.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso e.Button = MouseButtons.Left AndAlso e.ColumnIndex = 2 Then SpecificationGrid_ToggleUnitSystem()
     End Sub
 
     ''' <summary>
@@ -496,8 +498,11 @@ Partial Public Class MainForm
             ' The results are rebuilt only when there are any, and the spec sheet only if it has
             ' already been built.
             If ResultsCount > 0 Then
+                ' Bound anew, the grid keeps one row selected, so the chosen rows are chosen again for the spec sheet.
+                ResultsGridSelectedRowKeys = ResultsGrid.SelectedRows.Cast(Of DataGridViewRow).Select(Function(row) CStr(row.Cells("id").Value)).ToList
                 CreateAlternativeResultsTable()
                 PopulateResultsGrid()
+                ResultsGrid_Sorted(ResultsGrid, EventArgs.Empty)
             End If
 
             If SpecificationGrid.Columns.Count > 0 Then
@@ -505,7 +510,8 @@ Partial Public Class MainForm
                 ' The width is recomputed because the new unit text can be longer or shorter than
                 ' the old one.
                 SpecificationGrid.Columns(2).HeaderText = GetUnitSystemDisplayText()
-                SpecificationGrid.Columns(2).Width = SpecificationGrid.Columns(2).GetPreferredWidth(DataGridViewAutoSizeColumnMode.DisplayedCells, True)
+                ' Mono's GetPreferredWidth gives only the minimum width; AutoResizeColumn measures the cells.
+                SpecificationGrid.AutoResizeColumn(2, DataGridViewAutoSizeColumnMode.DisplayedCells)
             End If
 
         Finally

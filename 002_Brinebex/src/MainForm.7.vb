@@ -91,7 +91,7 @@ Partial Public Class MainForm
   Private ResultsGridCurrentRowKey As String
   Private ResultsGridSelectedRowKeys As List(Of String)
 
-  Private SpecificationGridUnitSystem As String = "SI"
+  Friend SpecificationGridUnitSystem As String = "SI"
   Private OptionGridFixedColumnCount As Integer = 2 ' first column and then DP ID
 
   Public CurrentProject As New Brinebex.Ixvofen.SelProgNet.Project
@@ -156,10 +156,11 @@ Partial Public Class MainForm
         .UpdateState(e)
       End With
     End If
-    If e.Button = System.Windows.Forms.MouseButtons.Right Then
+    Dim hti = Me.ResultsGrid.HitTest(e.X, e.Y)
+    ' Mono's grid sorts on a right click on a header too, so the rows are recorded for that as well.
+    If e.Button = System.Windows.Forms.MouseButtons.Right AndAlso hti.Type <> System.Windows.Forms.DataGridViewHitTestType.ColumnHeader Then
       Return
     End If
-    Dim hti = Me.ResultsGrid.HitTest(e.X, e.Y)
     If hti.Type <> System.Windows.Forms.DataGridViewHitTestType.ColumnHeader Then
       ' Any press outside a column header starts a drag carrying the grid itself.
       ' TreeView_DragEnter accepts only that data type.
@@ -375,6 +376,12 @@ Partial Public Class MainForm
   '-========================================
 
   Private Sub ResultsContextMenu_Opening(sender As Object, e As CancelEventArgs) Handles ResultsContextMenu.Opening
+    ' Mono's grid never raises CellContextMenuStripNeeded, so it is asked here for the clicked cell.
+    Dim hit As DataGridView.HitTestInfo = If(TypeOf Me.ResultsGrid.Tag Is DataGridViewState, DirectCast(Me.ResultsGrid.Tag, DataGridViewState).HitTestInfo, Nothing)
+    If hit Is Nothing OrElse hit.Type = DataGridViewHitTestType.None Then Return
+    Dim args As New DataGridViewCellContextMenuStripNeededEventArgs(hit.ColumnIndex, hit.RowIndex) With {.ContextMenuStrip = Me.ResultsContextMenu}
+    ResultsGrid_CellContextMenuStripNeeded(Me.ResultsGrid, args)
+    e.Cancel = args.ContextMenuStrip IsNot Me.ResultsContextMenu
   End Sub
 
 

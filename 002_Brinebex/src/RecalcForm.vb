@@ -11,8 +11,8 @@ Public Class RecalcForm
         ScrollToIndex(ConnType, 2)
         Duty.BaseValue = MainForm.DryCDuty.BaseValue
         AirOn.BaseValue = MainForm.DryCAmbient.BaseValue
-        FluidOn.BaseValue = MainForm.DryCFluidIn.Value
-        FluidOff.BaseValue = MainForm.DryCFluidOut.Value
+        FluidOn.BaseValue = MainForm.DryCFluidIn.BaseValue
+        FluidOff.BaseValue = MainForm.DryCFluidOut.BaseValue
         FlowRate.BaseValue = MainForm.DryCFlowRate.BaseValue
 
     End Sub
@@ -116,10 +116,11 @@ Public Class RecalcForm
         ' 0 leaves the text unchanged.
         If n > 0 Then val = val.Substring(0, n - 1)
         Dim att As XmlAttribute = xml.Attributes(recalcName)
-        If att IsNot Nothing AndAlso att.Value <> val Then
+        Dim figure As String = If(att Is Nothing, Nothing, InDisplayUnits(rowName, att.Value))
+        If att IsNot Nothing AndAlso figure <> val Then
             ' The cell is rewritten only when the new figure differs from that first figure, which
             ' always fills the format's first slot.
-            cell.Value = String.Format(My.Settings.TempRecalcFormat, val, att.Value)
+            cell.Value = String.Format(My.Settings.TempRecalcFormat, val, figure)
         End If
 
         ' For the part row, the options grid's price column header is set to the recalculated
@@ -135,6 +136,16 @@ Public Class RecalcForm
 
     End Sub
 
+
+    ''' <summary>The engine's figure, in base units, in the spec sheet's unit system as its cells show them.</summary>
+    Private Function InDisplayUnits(ByVal rowName As String, ByVal figure As String) As String
+        Dim column As DataColumn = MainForm.ResultsDataset.Tables("row").Columns(rowName)
+        If column Is Nothing OrElse Not column.ExtendedProperties.Contains("UnitCategory") Then Return figure
+        Dim quantity As New Brinebex.Ixvofen.SelProg.Variable(rowName, CStr(column.ExtendedProperties("UnitCategory")))
+        quantity.Unit = quantity.UnitCategory.UnitBySystem(MainForm.SpecificationGridUnitSystem)
+        quantity.BaseValue = Double.Parse(figure, Globalization.CultureInfo.InvariantCulture)
+        Return quantity.ToString("V")
+    End Function
 
     Private Sub UpdateCellTag(ByVal xml As XmlNode, ByVal rowName As String, ByVal recalcName As String)
         Dim id As String = xml.Attributes("id").Value
