@@ -67,7 +67,7 @@ Public Class PdfProducer
     End Enum
     ''' <summary>
     ''' Only the first letter of the LayoutFormat setting counts, and Option Compare Text makes the
-    ''' match case-insensitive. "k" and "o" pick their layouts and every other letter falls to the
+    ''' match case-insensitive. "l" and "o" pick their layouts and every other letter falls to the
     ''' Case Else layout.
     ''' </summary>
     Public ReadOnly Property Layoutformat As LayoutFormats
@@ -76,7 +76,7 @@ Public Class PdfProducer
             If format = "" Then format = "Lantabex"
             format = format.Substring(0, 1).ToLowerInvariant
             Select Case format
-                Case "k"
+                Case "l"
                     Return LayoutFormats.Lantabex
                 Case "o"
                     Return LayoutFormats.Oem
@@ -90,6 +90,9 @@ Public Class PdfProducer
     ''' </summary>
     Public Sub New(ByVal grid As DataGridView)
         Me._Grid = grid
+    End Sub
+    Shared Sub New()
+        PdfSharp.Fonts.GlobalFontSettings.FontResolver = New ReportFontResolver
     End Sub
     ''' <summary>
     ''' Dispatch is by object identity, so only the exact grid instances held by MainForm select a
@@ -146,7 +149,7 @@ Public Class PdfProducer
         pdf.Save(filename)
 
         ' ...and start a viewer.
-        System.Diagnostics.Process.Start(filename)
+        ReportViewer.Open(filename)
 
     End Sub
 
@@ -197,7 +200,7 @@ Public Class PdfProducer
         Next
         Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
         pdf.Save(filename)
-        System.Diagnostics.Process.Start(filename)
+        ReportViewer.Open(filename)
     End Sub
 
     ''' <summary>
@@ -231,11 +234,35 @@ Public Class PdfProducer
     ''' </summary>
     Private Sub SetDefaultPageSize(ByRef doc As Document)
         If Not RegionInfo.CurrentRegion.IsMetric Then
-            doc.DefaultPageSetup.PageFormat = PageFormat.Letter
-            doc.DefaultPageSetup.PageWidth = "8.5in"
-            doc.DefaultPageSetup.PageHeight = "11in"
+            PageSetupOf(doc).PageFormat = PageFormat.Letter
+            PageSetupOf(doc).PageWidth = "8.5in"
+            PageSetupOf(doc).PageHeight = "11in"
         End If
     End Sub
+
+    ''' <summary>
+    ''' MigraDoc 6 freezes the shared DefaultPageSetup, so a report sets up the page of its document's
+    ''' first section instead, made here from a copy of the default (A4 portrait).
+    ''' </summary>
+    Private Shared Function PageSetupOf(ByVal doc As Document) As PageSetup
+        If doc.Sections.Count = 0 Then doc.AddSection().PageSetup = doc.DefaultPageSetup.Clone()
+        Return doc.Sections(0).PageSetup
+    End Function
+
+    ''' <summary>
+    ''' MigraDoc 6 takes PageWidth and PageHeight as the page as printed, while this code sets them
+    ''' for the upright sheet and turns it with Orientation, so a landscape page gets them swapped.
+    ''' </summary>
+    Private Shared Function RendererOf(ByVal doc As Document) As DocumentRenderer
+        With PageSetupOf(doc)
+            If .Orientation = Orientation.Landscape Then
+                Dim width As Unit = .PageWidth
+                .PageWidth = .PageHeight
+                .PageHeight = width
+            End If
+        End With
+        Return New DocumentRenderer(doc)
+    End Function
 
     ''' <summary>
     ''' Returns the divisor that turns a grid column's pixel width into a table width in points, so
@@ -266,14 +293,14 @@ Public Class PdfProducer
         SetDefaultPageSize(mig)
         ' In landscape the page height is the horizontal extent, because PageWidth and PageHeight
         ' describe the sheet in portrait.
-        If mig.DefaultPageSetup.Orientation = Orientation.Portrait Then
-            maxViewWidth = mig.DefaultPageSetup.PageWidth.Inch
+        If PageSetupOf(mig).Orientation = Orientation.Portrait Then
+            maxViewWidth = PageSetupOf(mig).PageWidth.Inch
         Else
-            maxViewWidth = mig.DefaultPageSetup.PageHeight.Inch
+            maxViewWidth = PageSetupOf(mig).PageHeight.Inch
         End If
 
-        maxViewWidth -= mig.DefaultPageSetup.LeftMargin.Inch
-        maxViewWidth -= mig.DefaultPageSetup.RightMargin.Inch
+        maxViewWidth -= PageSetupOf(mig).LeftMargin.Inch
+        maxViewWidth -= PageSetupOf(mig).RightMargin.Inch
 
         Dim scalingfactor As Double = viewWidth / maxViewWidth
         ' 72 / pixInch converts pixels to points. Dividing by it here lets callers divide pixel
@@ -291,22 +318,22 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Portrait
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Portrait
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' Top and bottom margins are assigned twice; the later 25mm and 15mm values are the ones
         ' in effect.
-        mig.DefaultPageSetup.TopMargin = "25mm"
-        mig.DefaultPageSetup.BottomMargin = "15mm"
+        PageSetupOf(mig).TopMargin = "25mm"
+        PageSetupOf(mig).BottomMargin = "15mm"
         ' Must run after orientation and margins are set and before GetScalingFactor, so that
         ' table widths are computed for the final page size.
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         ' The group logo sits in the primary header, so it repeats on every page. It is 3.6cm wide
-        ' with its aspect ratio kept, and right-aligned except in the 'k' layout.
+        ' with its aspect ratio kept, and right-aligned except in the Lantabex layout.
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -331,7 +358,7 @@ Public Class PdfProducer
         Dim detailFormat As ParagraphAlignment = ParagraphAlignment.Left
 
         Dim para As Paragraph
-        ' In the 'k' layout the customer block goes right-aligned into the header and repeats on
+        ' In the Lantabex layout the customer block goes right-aligned into the header and repeats on
         ' every page. Otherwise it is a body paragraph on the first page only.
         If Me.Layoutformat = LayoutFormats.Lantabex Then
             detailFormat = ParagraphAlignment.Right
@@ -447,7 +474,7 @@ Public Class PdfProducer
 
         End If
 
-        ' The company logo goes into the footer only outside the 'k' layout. The 'k' layout prints
+        ' The company logo goes into the footer only outside the Lantabex layout. The Lantabex layout prints
         ' the company suffix line instead.
         If My.Settings.CompanyLogo <> "" Then
             If Me.Layoutformat <> LayoutFormats.Lantabex Then
@@ -462,7 +489,7 @@ Public Class PdfProducer
             End If
 
         End If
-        ' The footer text is right-aligned, or left-aligned in the 'k' layout. It holds the
+        ' The footer text is right-aligned, or left-aligned in the Lantabex layout. It holds the
         ' company name, the optional suffix, a blank line, then CompanyLine1 and CompanyLine2.
         para = sec.Footers.Primary.AddParagraph()
         para.Format.Alignment = ParagraphAlignment.Right
@@ -615,14 +642,14 @@ Public Class PdfProducer
             Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -657,17 +684,17 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Portrait
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Portrait
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' As in the specification report, the later 25mm and 15mm margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "25mm"
-        mig.DefaultPageSetup.BottomMargin = "15mm"
+        PageSetupOf(mig).TopMargin = "25mm"
+        PageSetupOf(mig).BottomMargin = "15mm"
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -859,14 +886,14 @@ Public Class PdfProducer
             pdf.Save(filename)
 
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -879,17 +906,17 @@ Public Class PdfProducer
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = Orientation.Landscape
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = Orientation.Landscape
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' The later 20mm top and bottom margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "20mm"
-        mig.DefaultPageSetup.BottomMargin = "20mm"
+        PageSetupOf(mig).TopMargin = "20mm"
+        PageSetupOf(mig).BottomMargin = "20mm"
         SetDefaultPageSize(mig)
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -947,7 +974,7 @@ Public Class PdfProducer
         table.Format.Font.Name = "Arial Unicode MS"
         table.Format.Font.Size = 10
         Dim width As Unit
-        With mig.DefaultPageSetup
+        With PageSetupOf(mig)
             ' The requirements block spans the printable landscape width in three equal columns;
             ' PageHeight is the horizontal extent in landscape. For A4: 297 - 25 - 10 = 262 mm, so
             ' each column is about 87.3 mm.
@@ -1384,7 +1411,7 @@ Public Class PdfProducer
         Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
         Dim outline As PdfOutline = pdf.Outlines.Add("Results", page, True, PdfOutlineStyle.Bold, XColors.Blue)
 
-        Dim renderer As New DocumentRenderer(mig)
+        Dim renderer As DocumentRenderer = RendererOf(mig)
         renderer.PrepareDocument()
         Dim pageCount As Integer = renderer.FormattedDocument.PageCount
         For idx As Integer = 0 To pageCount - 1
@@ -1407,14 +1434,14 @@ Public Class PdfProducer
             pdf.Save(filename)
 
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
 
@@ -1439,7 +1466,7 @@ Public Class PdfProducer
             filename = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
     End Sub
     ''' <summary>
@@ -1466,14 +1493,14 @@ Public Class PdfProducer
             Dim filename As String = MainForm.TempFileList.Add("", ".pdf")
             pdf.Save(filename)
             ' ...and start a viewer.
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
         If Me.FileFormat = FileFormats.Rtf Then
             Dim rtf As New RtfDocumentRenderer
             Dim filename As String = MainForm.TempFileList.Add("", ".rtf")
             rtf.Render(mig, filename, CType(Nothing, String))
-            System.Diagnostics.Process.Start(filename)
+            ReportViewer.Open(filename)
         End If
 
     End Sub
@@ -1487,14 +1514,14 @@ Public Class PdfProducer
         mig = New Document()
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
-        mig.DefaultPageSetup.Orientation = orientation
-        mig.DefaultPageSetup.TopMargin = "11mm"
-        mig.DefaultPageSetup.LeftMargin = "25mm"
-        mig.DefaultPageSetup.RightMargin = "10mm"
-        mig.DefaultPageSetup.BottomMargin = "11mm"
+        PageSetupOf(mig).Orientation = orientation
+        PageSetupOf(mig).TopMargin = "11mm"
+        PageSetupOf(mig).LeftMargin = "25mm"
+        PageSetupOf(mig).RightMargin = "10mm"
+        PageSetupOf(mig).BottomMargin = "11mm"
         ' The later 20mm top and bottom margins are the ones in effect.
-        mig.DefaultPageSetup.TopMargin = "20 mm"
-        mig.DefaultPageSetup.BottomMargin = "20 mm"
+        PageSetupOf(mig).TopMargin = "20 mm"
+        PageSetupOf(mig).BottomMargin = "20 mm"
         SetDefaultPageSize(mig)
 
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
@@ -1503,7 +1530,7 @@ Public Class PdfProducer
         ' they run.
         Me._Grid = grid
 
-        Dim sec As Section = mig.AddSection()
+        Dim sec As Section = mig.LastSection
         If My.Settings.GroupLogo <> "" Then
             Dim logo_ As Shapes.Image = sec.Headers.Primary.AddImage(PathUtil.LocateFile(My.Settings.GroupLogo))
             logo_.Width = "3.6cm"
@@ -1529,7 +1556,7 @@ Public Class PdfProducer
         Dim detailFormat As ParagraphAlignment = ParagraphAlignment.Left
 
 
-        ' Both branches put the customer block into the header; only the 'k' layout right-aligns
+        ' Both branches put the customer block into the header; only the Lantabex layout right-aligns
         ' it.
         If Me.Layoutformat = LayoutFormats.Lantabex Then
             detailFormat = ParagraphAlignment.Right
@@ -1705,7 +1732,7 @@ Public Class PdfProducer
         Dim outline As PdfOutline = pdf.Outlines.Add(headerText, page, True, PdfOutlineStyle.Bold, XColors.Blue)
 
 
-        Dim renderer As New DocumentRenderer(mig)
+        Dim renderer As DocumentRenderer = RendererOf(mig)
         Try
             ' A grid without columns gets one table column here so the document can still be laid
             ' out. A layout error is shown in a message box and processing continues.
@@ -1756,7 +1783,7 @@ Public Class PdfProducer
         table.Format.Font.Name = "Arial Unicode MS"
         table.Format.Font.Size = 10
         Dim width As Unit
-        With mig.DefaultPageSetup
+        With PageSetupOf(mig)
             ' PageHeight is the horizontal extent in landscape. The printable width is split into
             ' three equal columns, about 87.3 mm each on A4.
             width = .PageHeight
