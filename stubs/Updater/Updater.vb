@@ -45,7 +45,10 @@ Module Updater
             Console.WriteLine($"{program} {installed} is the current version ({feed})")
             Return NO_UPDATE
           End If
-          Console.WriteLine($"{program} {offered} is available; this is {installed} ({feed})")
+          Dim message As String = $"{program} {offered} is available; this is {installed} ({feed})"
+          Console.WriteLine(message)
+          ' Checking at the user's request, it shows what it found (a real updater offers the download).
+          If command = "/checknow" AndAlso Environment.GetEnvironmentVariable("DISPLAY") <> "" Then Windows.Forms.MessageBox.Show(message, name)
           Return 0
         Case Else
           Console.Error.WriteLine("Use: /justcheck | /checknow | /configure [URL]")
