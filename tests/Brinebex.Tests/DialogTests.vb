@@ -7,6 +7,10 @@ Imports Brinebex.Ixvofen.SelProgNet
 <Collection("Program")>
 Public Class DialogTests
 
+    Public Sub New()
+        MainFormHost.Fresh()
+    End Sub
+
     Private Shared Function Adiabatic(dryBulb As Double, rh As Double, airOn As Double, width As UInteger, length As UInteger) As AdiabaticCalculator
         Dim c As New AdiabaticCalculator With {.AirFlow = 10.4, .CoilsPerUnit = 2, .CoilWidth = width, .CoilLength = length, .AutoEnhanceNozzleRows = False}
         c.NozzleRows = c.NozzleRowsStd

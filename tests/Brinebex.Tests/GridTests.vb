@@ -5,6 +5,10 @@ Imports System.Windows.Forms
 <Collection("Program")>
 Public Class GridTests
 
+    Public Sub New()
+        MainFormHost.Fresh()
+    End Sub
+
     Private Shared Function SelectCoolers(ByVal modelFilter As String) As MainForm
         Dim form As MainForm = MainFormHost.Window()
         form.ModelNameFilter.Text = modelFilter
@@ -120,6 +124,7 @@ Public Class GridTests
             Assert.NotEqual(dutyUnit, GridUtil.FindGridCell(spec, CStr(spec.Columns(3).Tag), "capacity").OwningRow.Cells("units").Value)
             Assert.Equal(5, spec.Columns.Count)
         Finally
+            Global.My.MyProject.Forms.RecalcForm.Close()
             form.UnitSystem = unitSystem
         End Try
     End Sub
@@ -145,6 +150,7 @@ Public Class GridTests
             Assert.EndsWith(" (77.0)", CStr(airOn.Value))
             Assert.Empty(MainFormHost.Captions)
         Finally
+            Global.My.MyProject.Forms.RecalcForm.Close()
             form.UnitSystem = unitSystem
         End Try
     End Sub

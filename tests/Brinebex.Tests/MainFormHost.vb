@@ -22,6 +22,11 @@ Friend Module MainFormHost
         Return form
     End Function
 
+    ''' <summary>Closes the window, so that each test opens it anew as the program starts.</summary>
+    Friend Sub Fresh()
+        Global.My.MyProject.Forms.MainForm = Nothing
+    End Sub
+
     Friend Sub Answering(ByVal action As Action)
         Captions.Clear()
         Dim timer As New Timer With {.Interval = 100}

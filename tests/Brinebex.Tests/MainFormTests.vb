@@ -3,6 +3,10 @@ Imports System.Windows.Forms
 <Collection("Program")>
 Public Class MainFormTests
 
+    Public Sub New()
+        MainFormHost.Fresh()
+    End Sub
+
     <Fact>
     Public Sub StartShowsTheProductPanelsAndMenus()
         Dim form As MainForm = MainFormHost.Window()
@@ -43,6 +47,31 @@ Public Class MainFormTests
         form.CondTD.BaseValue = 15
         Assert.Single(MainFormHost.Captions)
         Assert.Empty(models)
+        ' A selection in range works again, and leaves the window as a user would.
+        Assert.NotEmpty(SelectModels(form.CondSelect, form.CondDuty, 100))
     End Sub
+
+    <Fact>
+    Public Sub NetPriceIsDiscountedOnceInEveryUnitSystem()
+        Dim form As MainForm = MainFormHost.Window()
+        Dim discounts As DiscountsForm = Global.My.MyProject.Forms.DiscountsForm
+        Dim unitSystem As Object = form.UnitSystem
+        discounts.DiscountSetList.SelectedValue = "NETT"
+        Try
+            form.UnitSystem = "SI"
+            Dim si As Object = SelectPrice(form)
+            form.UnitSystem = "Metric"
+            Assert.Equal(si, SelectPrice(form))
+            Assert.True(CDbl(si) < 12900)
+        Finally
+            discounts.DiscountSetList.SelectedValue = "LIST"
+            form.UnitSystem = unitSystem
+        End Try
+    End Sub
+
+    Private Shared Function SelectPrice(ByVal form As MainForm) As Object
+        SelectModels(form.CondSelect, form.CondDuty, 100)
+        Return form.ResultsGrid.Rows(0).Cells("price").Value
+    End Function
 
 End Class

@@ -11,9 +11,17 @@ Imports PdfSharp.Pdf.IO
 <Collection("Library")>
 Public Class ReportTests
 
+    Public Sub New()
+        MainFormHost.Fresh()
+    End Sub
+
     Private Shared ReadOnly Viewer As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private Shared ReadOnly Forms As Object = Setup()
-    Private Shared ReadOnly Main As MainForm = Forms.MainForm
+    Private Shared ReadOnly Property Main As MainForm
+        Get
+            Return MainFormHost.Window()
+        End Get
+    End Property
 
     ''' <summary>Registers the stand-in viewers; returns the program's default form instances.</summary>
     Private Shared Function Setup() As Object
@@ -36,6 +44,8 @@ Public Class ReportTests
     Private Shared Function Selection(ByVal ParamArray models() As String) As DataGridView
         Dim rows As String = String.Concat(models.Select(Function(m As String, i As Integer) String.Format(CultureInfo.InvariantCulture,
             "<row id=""{0}"" model=""{1}"" capacity=""{2}"" visible=""1"" />", i + 1, System.Security.SecurityElement.Escape(m), 10.5 + i)))
+        ' On the results tab first: moving there from the requirements runs a selection of its own.
+        MainFormHost.Answering(Sub() Member(Main, "TabControl1").SelectedIndex = 1)
         Invoke("LoadResultsDataset", "<selection type=""cool""><requirements duty=""10"" /><schema>" &
             "<field name=""id"" data-type=""string"" shortdesc=""Id"" /><field name=""model"" data-type=""string"" shortdesc=""Model"" column=""1"" />" &
             "<field name=""capacity"" data-type=""number"" shortdesc=""Capacity"" column=""2"" /><field name=""visible"" data-type=""number"" shortdesc=""Visible"" />" &

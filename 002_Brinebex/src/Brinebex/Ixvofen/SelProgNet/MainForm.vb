@@ -267,20 +267,11 @@ Imports DRADEVOProductSelector
             ' current is not rebuilt.
             If AlternativeResultsTable IsNot Nothing AndAlso AlternativeResultsTable.TableName = SpecificationGridUnitSystem Then Exit Sub
 
-            ' This is a copy so the raw table keeps its base values for other unit systems.
+            ' This is a copy so the raw table keeps its base values for other unit systems. Its
+            ' prices are already net: UpdateResultsDatasetWithAdiabaticPrice discounted them.
             Dim AlternativeDataTable As DataTable = ResultsDataset.Tables("row").Copy
             AlternativeResultsTable = AlternativeDataTable
             AlternativeDataTable.TableName = SpecificationGridUnitSystem
-
-            DiscountManager.CustGroup = DiscountsForm.DiscountSetList.SelectedValue
-            DiscountManager.ProductType = ProductType
-
-            Try
-                DiscountManager.Multiplier = DiscountsForm.Multiplier.Value
-            Catch ex As Exception
-                ' Falls back to a multiplier of 1 when the form value cannot be read.
-                DiscountManager.Multiplier = 1
-            End Try
 
             For Each Row As DataRow In AlternativeDataTable.Rows
                 For Each Column As DataColumn In AlternativeDataTable.Columns
@@ -294,18 +285,6 @@ Imports DRADEVOProductSelector
                         ' This runs for every row, but only the first pass has a "{0}" left to
                         ' fill. Later passes leave the caption unchanged.
                         Column.Caption = String.Format(Column.Caption, Variable.Unit.Symbol)
-                    End If
-
-                    ' Bugfix 22Oct08 - Added a try/catch block
-                    If Column.ColumnName = "price" Then
-                        Try
-                            ' A failed discount lookup sets the price to 0, which the grid's price
-                            ' format shows as "POA".
-                            Row(Column.ColumnName) = DiscountManager.NettPrice(CStr(Row("range")), CDbl(Row(Column.ColumnName)))
-                        Catch ex As Exception
-                            Console.WriteLine(ex.Message)
-                            Row(Column.ColumnName) = 0
-                        End Try
                     End If
                 Next
             Next
