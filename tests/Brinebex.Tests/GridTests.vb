@@ -124,7 +124,6 @@ Public Class GridTests
             Assert.NotEqual(dutyUnit, GridUtil.FindGridCell(spec, CStr(spec.Columns(3).Tag), "capacity").OwningRow.Cells("units").Value)
             Assert.Equal(5, spec.Columns.Count)
         Finally
-            Global.My.MyProject.Forms.RecalcForm.Close()
             form.UnitSystem = unitSystem
         End Try
     End Sub
