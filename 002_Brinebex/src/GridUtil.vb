@@ -136,4 +136,19 @@ Public Class GridUtil
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The shown columns of the rows that hold a selected cell, tab-separated, with the header line
+    ''' first when the grid's copy mode always includes it: what GetClipboardContent gives, which
+    ''' under Mono holds the hidden columns too.
+    ''' </summary>
+    Public Shared Function GetClipboardText(ByVal grid As DataGridView) As String
+        Dim columns = grid.Columns.Cast(Of DataGridViewColumn)().Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+        Dim lines As New List(Of String)
+        If grid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText Then lines.Add(String.Join(vbTab, columns.Select(Function(c) c.HeaderText)))
+        For Each row As DataGridViewRow In grid.Rows
+            If row.Cells.Cast(Of DataGridViewCell)().Any(Function(c) c.Selected) Then lines.Add(String.Join(vbTab, columns.Select(Function(c) row.Cells(c.Index).FormattedValue)))
+        Next
+        Return String.Join(vbCrLf, lines)
+    End Function
+
 End Class

@@ -425,6 +425,7 @@ Partial Public Class MainForm
       End If
 
       CurrentProject = New Project(filename)
+      CurrentItemAddedToProject = False
 
       UpdateProjectPane()
 
@@ -610,6 +611,8 @@ Partial Public Class MainForm
   Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
     ' Going through tab 0 makes the change to tab 1 register even when tab 1 is already selected.
     TabControl1.SelectedIndex = 0
+    ' Set too when tab 0 was shown already, after a project item cleared it.
+    TabControl1LastSelectedTab = TabPage1
     TabControl1.SelectedIndex = 1
     UpdateStatusBar()
   End Sub
@@ -625,6 +628,8 @@ Partial Public Class MainForm
     ' Removing the columns also drops any sort order left over from the last results.
     ResultsGrid.Columns.Clear()
     SpecificationGrid.Columns.Clear()
+    ' Mono's grid throws when its columns go while it still holds rows and a current cell.
+    OptionsGrid.Rows.Clear()
     OptionsGrid.Columns.Clear()
 
     ResumeLayout()

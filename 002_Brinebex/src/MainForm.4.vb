@@ -183,10 +183,10 @@ Partial Public Class MainForm
                         End If
 
                         ' The format has no negative section and "POA" as its zero section, so
-                        ' 1234.567 shows as "1234.57" and a zero net price shows as "POA".
+                        ' 1234.567 shows as "1234.57" and a zero net price shows as "POA". The
+                        ' price is net already: UpdateResultsDatasetWithAdiabaticPrice discounted it.
                         If rowName = "price" Then
-                            'convert to customer group value
-                            cell.Value = DiscountManager.NettPrice(range, cell.Value).ToString("#.##;;POA")
+                            cell.Value = CDbl(cell.Value).ToString("#.##;;POA")
                         End If
 
 

@@ -24,6 +24,8 @@ Partial Public Class MainForm
         Dim options_x As Integer
         Dim c As DataGridViewColumn
 
+        ' Mono's grid throws when its columns go while it still holds rows and a current cell.
+        OptionsGrid.Rows.Clear()
         OptionsGrid.Columns.Clear()
         OptionsGrid.Show()
         ' The offsets start at -1 so the range check in RecalculateOptionsColumnTotals rejects
@@ -188,8 +190,9 @@ Partial Public Class MainForm
                             End If
                         End With
                         ' Option prices get the same discount and multiplier as the base price,
-                        ' using the result's range.
-                        o.Value = DiscountManager.NettPrice(range, o.Value)
+                        ' using the result's range. One priced on the model's price is net
+                        ' already: the results hold net prices.
+                        If Not o.Formula.Contains("price") Then o.Value = DiscountManager.NettPrice(range, o.Value)
                         labelLength = Math.Max(labelLength, o.Text.Length)
                     Next
 
@@ -401,15 +404,17 @@ Partial Public Class MainForm
                     For r As Integer = OptionGridPriceRow + 1 To OptionGridTotalRow - 1
                         If TypeOf .Rows(r).Cells(e.ColumnIndex) Is DataGridViewComboBoxCell Then
                             With DirectCast(.Rows(r).Cells(e.ColumnIndex), DataGridViewComboBoxCell)
-                                If TypeOf .Value Is DataManager.Option Then
-                                    With DirectCast(.Value, DataManager.Option)
+                                ' Mono's combo cell takes the chosen item's text as its value, not the item.
+                                Dim chosen As Object = If(TypeOf .Value Is String, DirectCast(.DataSource, List(Of DataManager.Option)).Find(Function(o) o.Text = .Value), .Value)
+                                If TypeOf chosen Is DataManager.Option Then
+                                    With DirectCast(chosen, DataManager.Option)
                                         columnCellTotal.Value += CDbl(.Value)
                                     End With
                                 Else
                                     ' A cell with no option holds Nothing, and CDbl(Nothing) is 0,
                                     ' so it adds nothing. For example, a base of 1000.00 with
                                     ' options of 150 and an empty cell gives 1150.00.
-                                    columnCellTotal.Value += CDbl(.Value)
+                                    columnCellTotal.Value += CDbl(chosen)
                                 End If
                             End With
                         End If

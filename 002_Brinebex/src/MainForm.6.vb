@@ -82,7 +82,8 @@ Partial Public Class MainForm
                 Else
                     Me.ResultsGrid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithoutHeaderText
                 End If
-                If Me.ResultsGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetDataObject(Me.ResultsGrid.GetClipboardContent())
+                ' Mono's GetClipboardContent holds the hidden columns too.
+                If Me.ResultsGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetText(GridUtil.GetClipboardText(Me.ResultsGrid))
 
             ElseIf (Me.TabControl1.SelectedIndex = 2) Then
                 Me.SpecificationGrid.SelectAll()
@@ -91,7 +92,8 @@ Partial Public Class MainForm
                 Else
                     Me.SpecificationGrid.ClipboardCopyMode = DataGridViewClipboardCopyMode.EnableWithoutHeaderText
                 End If
-                If Me.SpecificationGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetDataObject(Me.SpecificationGrid.GetClipboardContent())
+                ' Mono's GetClipboardContent holds the hidden columns too.
+                If Me.SpecificationGrid.SelectedCells.Count > 0 Then System.Windows.Forms.Clipboard.SetText(GridUtil.GetClipboardText(Me.SpecificationGrid))
             End If
         End If
     End Sub
@@ -285,7 +287,10 @@ Partial Public Class MainForm
         Me.CurrentProject = New Brinebex.Ixvofen.SelProgNet.Project
         Me.CurrentProject.Engineer.Name = My.Settings.EngineerName
         Me.CurrentProject.Engineer.EmailAddress = My.Settings.EngineerEmail
+        ' A new or opened project takes the next Add as a new item.
+        Me.CurrentItemAddedToProject = False
         Me.UpdateProjectPane()
+        ConfigureWindowTitle()
     End Function
 
     Private Function OpenProject() As DialogResult
@@ -308,6 +313,7 @@ Partial Public Class MainForm
                     Filename = .FileName
 
                     Me.CurrentProject = New Brinebex.Ixvofen.SelProgNet.Project(Filename)
+                    Me.CurrentItemAddedToProject = False
                     UpdateProjectPane()
                     ConfigureWindowTitle()
                     MruList.Add(openFile.FileName)
@@ -331,6 +337,7 @@ Partial Public Class MainForm
         ' list stay as they were.
         Try
             Me.CurrentProject = New Brinebex.Ixvofen.SelProgNet.Project(filename)
+            Me.CurrentItemAddedToProject = False
             UpdateProjectPane()
             ConfigureWindowTitle()
             MruList.Add(filename)
@@ -450,7 +457,7 @@ Partial Public Class MainForm
         SaveProject()
     End Sub
 
-    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintTest.Click
+    Private Sub PrintToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintTest.Click, PrintToolStripMenuItem.Click
         My.Forms.PrintDialog.ShowDialog()
     End Sub
 
@@ -478,7 +485,9 @@ Partial Public Class MainForm
             Dim ID As String = CStr(Row.Cells("id").Value)
             ' Each selected grid row is matched to its XML row by the "id" cell.
             Dim Node As Xml.XmlNode = Me.ResultsDoc.SelectSingleNode("//results/row[@id='" & ID & "']")
-            Me.CurrentProject.Items(Me.CurrentProject.Items.Count - 1).Results.Add(Node)
+            ' A row that the item holds already is not added again.
+            Dim Results As Brinebex.Ixvofen.SelProgNet.ProjectItemResultsCollection = Me.CurrentProject.Items(Me.CurrentProject.Items.Count - 1).Results
+            If Not Results.Contains(ID) Then Results.Add(Node)
         Next
         Me.UpdateProjectPane()
     End Sub

@@ -280,9 +280,9 @@ Public Class PdfProducer
         Next
 
         Dim pixInch As Integer = 0
-        ' DPI is read from the grid's own display surface, so the result follows the screen the
-        ' grid is shown on.
-        Using graphics = Me._Grid.CreateGraphics
+        ' DPI is read from the main window's display surface, the screen the grid is shown on. A
+        ' grid that Mono has not shown yet would get its handle here and paint no more.
+        Using graphics = MainForm.CreateGraphics
             pixInch = CType(graphics.DpiX, Integer)
         End Using
         viewWidth = viewWidth / pixInch

@@ -163,6 +163,8 @@ Partial Public Class ValueWithUnits
                 If NumericUpDown1.Text = "" Then
                     Return 0
                 Else
+                    ' Mono doesn't mark every typed text as an edit, so Value alone may keep the old number.
+                    NumericUpDown1.GetType().GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(NumericUpDown1, Nothing)
                     Return Me.NumericUpDown1.Value
                 End If
             Else

@@ -74,4 +74,88 @@ Public Class MainFormTests
         Return form.ResultsGrid.Rows(0).Cells("price").Value
     End Function
 
+    <Fact>
+    Public Sub ATypedValueIsTakenBySelect()
+        Dim form As MainForm = MainFormHost.Window()
+        SelectModels(form.CoolSelect, form.CoolDuty, 5)
+        ' Typed into the up-down's own text box, as the user types, after a selection read it.
+        Dim box As TextBox = form.CoolTD.NumericUpDown1.Controls.OfType(Of TextBox)().Single()
+        box.Text = "7"
+        MainFormHost.Answering(Sub() form.SelectButton.PerformClick())
+        Assert.Equal("7.0", box.Text)
+        Assert.Equal(7.0, CDbl(form.ResultsDoc.SelectSingleNode("//requirements").Attributes("td").Value))
+    End Sub
+
+    <Fact>
+    Public Sub AChosenOptionIsAddedToTheTotal()
+        Dim form As MainForm = MainFormHost.Window()
+        SelectPrice(form)
+        form.TabControl1.SelectedIndex = 2
+        form.TabControl1.SelectedIndex = 3
+        Dim grid As DataGridView = form.OptionsGrid
+        Dim column As Integer = grid.Columns.Count - 1
+        Dim cells = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) TryCast(r.Cells(column), DataGridViewComboBoxCell)).Where(Function(c) c IsNot Nothing AndAlso c.DataSource IsNot Nothing).ToList()
+        Dim cell As DataGridViewComboBoxCell = cells(0)
+        Dim others As Double = cells.Skip(1).Sum(Function(c) DirectCast(c.Value, DataManager.Option).Value)
+        Dim chosen As DataManager.Option = cell.DataSource(1)
+        ' Chosen from the cell's drop-down, as the user chooses it; moving the mouse off the cell ends the edit.
+        grid.CurrentCell = cell
+        grid.BeginEdit(True)
+        DirectCast(grid.EditingControl, ComboBox).SelectedIndex = 1
+        grid.CurrentCell = Nothing
+        Dim total As DataGridViewCell = grid.Rows(grid.Rows.Count - 1).Cells(column)
+        Assert.Equal(CDbl(grid.Rows(0).Cells(column).Value) + chosen.Value + others, CDbl(total.Value), 2)
+        Assert.EndsWith("[with options]", grid.Columns(column).HeaderText)
+    End Sub
+
+    <Fact>
+    Public Sub EveryPriceIsDiscountedOnce()
+        Dim form As MainForm = MainFormHost.Window()
+        Dim discounts As DiscountsForm = Global.My.MyProject.Forms.DiscountsForm
+        Dim list As Double = CDbl(SelectPrice(form))
+        discounts.DiscountSetList.SelectedValue = "NETT"
+        Try
+            Dim net As Double = CDbl(SelectPrice(form))
+            form.ResultsGrid.ClearSelection()
+            form.ResultsGrid.Rows(0).Selected = True
+            form.TabControl1.SelectedIndex = 2
+            Dim spec As DataGridView = form.SpecificationGrid
+            Assert.Equal(net, CDbl(GridUtil.FindGridCell(spec, CStr(spec.Columns(3).Tag), "price").Value))
+            ' An option priced on the price: the list price's share, discounted once (cond x0.60).
+            form.TabControl1.SelectedIndex = 3
+            Dim epoxy As DataManager.Option = form.OptionsGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) TryCast(r.Cells(2), DataGridViewComboBoxCell)).
+                Where(Function(c) c IsNot Nothing AndAlso c.DataSource IsNot Nothing).SelectMany(Function(c) DirectCast(c.DataSource, List(Of DataManager.Option))).Single(Function(o) o.Name = "EPOXY")
+            Assert.Equal(Math.Round(list * 0.12 * 0.6, 2), epoxy.Value, 2)
+        Finally
+            discounts.DiscountSetList.SelectedValue = "LIST"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewOrOpenedProjectTakesTheNextAddAsANewItemAndARowOnce()
+        Dim form As MainForm = MainFormHost.Window()
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".selprog")
+        Try
+            SelectModels(form.CoolSelect, form.CoolDuty, 5)
+            form.ResultsGrid.ClearSelection()
+            form.ResultsGrid.Rows(0).Selected = True
+            form.AddToProjectToolStripMenuItem.PerformClick()
+            form.AddToProjectToolStripMenuItem.PerformClick()
+            Assert.Equal(1, form.CurrentProject.Items(0).Results.Count)
+            form.CurrentProject.FullPath = file
+            form.SaveToolStripMenuItem.PerformClick()
+            ' Opened as a file named on the command line is.
+            GetType(MainForm).GetMethod("ReopenProject", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {file})
+            form.AddToProjectToolStripMenuItem.PerformClick()
+            Assert.Equal(2, form.CurrentProject.Items.Count)
+            form.SaveToolStripMenuItem.PerformClick()
+            form.NewToolStripMenuItem.PerformClick()
+            Assert.Contains("New Project", form.Text)
+            form.AddToProjectToolStripMenuItem.PerformClick()
+            Assert.Equal(1, form.CurrentProject.Items.Count)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class

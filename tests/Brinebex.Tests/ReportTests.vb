@@ -113,7 +113,8 @@ Public Class ReportTests
         CopyResults(True)
         Dim lines() As String = Clipboard.GetText().Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal(3, lines.Length)
-        Assert.Contains(vbTab & "CB12" & vbTab, lines(2))
+        ' The shown columns only: the hidden key column "id" is left out.
+        Assert.Equal("CB12" & vbTab & "11.5", lines(2))
     End Sub
 
     <Fact>

@@ -8,6 +8,8 @@ Namespace My
             form.Heading.Text = String.Format(form.Heading.Text, Application.Info.Title)
             form.Details.Text = e.Exception.ToString()
             form.ShowDialog()
+            ' Under Mono the message loop can outlast Application.Exit here, so the program is ended.
+            If e.ExitApplication Then System.Windows.Forms.Application.Exit() : End
         End Sub
 
     End Class
