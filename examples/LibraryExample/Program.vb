@@ -14,6 +14,9 @@ Module Program
         "  sql [pattern] [connection string]   wildcards to SQL, then try to open the connection" & vbLf &
         "  label <file> [server]               clean label data and print it with lpr (default localhost);" & vbLf &
         "                                      a .bmp file goes to a Datamax image load file instead" & vbLf &
+        "                                      and an .ipl file is cleaned and printed through Intermec (tags kept as text)" & vbLf &
+        "  collection <property> <operator> <value> <sort> <name=size>..." & vbLf &
+        "                                      items filtered by Name or Size with a CompareOperator, then sorted (""Name desc"")" & vbLf &
         "  enum | file <path> | user           EnumUtil table, FileUtil.IsValidPath, UserUtil.GetUserName" & vbLf &
         "  techinfo [file]                     write the tech info report"
 
@@ -50,6 +53,17 @@ Module Program
                 Dim exitCode As Integer = cmd.Run()
                 Console.Write(cmd.StandardOutput & cmd.StandardError)
                 Console.WriteLine("Exit code: " & exitCode)
+            Case "collection"
+                ' Filter by a property with a CompareOperator, then sort by keys such as "Name desc".
+                Dim col As New Items
+                For Each s As String In args.Skip(5)
+                    col.Add(New Item With {.Name = s.Split("="c)(0), .Size = CDbl(s.Substring(s.IndexOf("="c) + 1))})
+                Next
+                Dim value As Object = args.ElementAtOrDefault(3)
+                If IsNumeric(value) Then value = CDbl(value)
+                For Each i As Item In col.Filter(arg1, [Enum].Parse(GetType(CompareOperator), arg2, True), value).Sort(args.ElementAtOrDefault(4))
+                    Console.WriteLine("{0} = {1}", i.Name, i.Size)
+                Next
             Case "sql"
                 Console.WriteLine("LIKE pattern: " & SqlUtil.NormalizeWildcards(If(arg1 = "", "FRB*", arg1), SqlUtil.WildcardOption.Both))
                 Console.WriteLine("Opening the connection (up to six tries, about 30 s)...")
@@ -63,6 +77,12 @@ Module Program
                     Return 0
                 End If
                 Dim data As String = File.ReadAllText(arg1)
+                If arg1.EndsWith(".ipl", StringComparison.OrdinalIgnoreCase) Then
+                    Console.Write(Printing.Intermec.Clean(data))
+                    Printing.Intermec.PrintString(data, If(arg2 = "", "localhost", arg2))
+                    Console.WriteLine("Sent with lpr as Intermec data.")
+                    Return 0
+                End If
                 Console.WriteLine(Printing.Generic.Clean(data).Replace(ChrW(1), "<SOH>").Replace(ChrW(2), "<STX>").Replace(ChrW(27), "<ESC>"))
                 Printing.Generic.PrintString(data, If(arg2 = "", "localhost", arg2))
                 Console.WriteLine("Sent with lpr.")
@@ -84,11 +104,26 @@ Module Program
                 Console.WriteLine(Usage)
                 Return 2
         End Select
-        Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is IOException OrElse TypeOf ex Is FormatException
+        Catch ex As Exception When TypeOf ex Is ArgumentException OrElse TypeOf ex Is IOException OrElse TypeOf ex Is FormatException OrElse TypeOf ex Is InvalidCastException
             Console.WriteLine("Error: " & ex.Message)
             Return 1
         End Try
         Return 0
     End Function
+
+    Private Class Item
+        Public Property Name As String
+        Public Property Size As Double
+    End Class
+
+    ''' <summary>The collection command's items, keyed by name.</summary>
+    Private Class Items : Inherits KeyedCollection(Of String, Item)
+        Protected Overrides Function CreateNew() As KeyedCollection(Of String, Item)
+            Return New Items
+        End Function
+        Protected Overrides Function GetKeyForItem(ByVal item As Item) As String
+            Return item.Name
+        End Function
+    End Class
 
 End Module

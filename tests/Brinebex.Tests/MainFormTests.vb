@@ -15,6 +15,14 @@ Public Class MainFormTests
         Assert.Contains("New Project", form.Text)
     End Sub
 
+    <Fact>
+    Public Sub SplashShowsThePicturesTheLogoSettingsName()
+        Using splash As New SplashScreen1
+            splash.Show()
+            Assert.True({splash.BrinebexLogo, splash.BrinebexIxvofenLogo, splash.BrinebexHxLogo}.All(Function(p) p.Image IsNot Nothing))
+        End Using
+    End Sub
+
     Private Shared Function SelectModels(ByVal button As ToolStripButton, ByVal duty As ValueWithUnits, ByVal baseDuty As Double) As String()
         Dim form As MainForm = MainFormHost.Window()
         MainFormHost.Answering(Sub()

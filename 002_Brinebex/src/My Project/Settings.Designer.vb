@@ -81,7 +81,7 @@ Namespace My
         End Property
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("Placeholder.png")> _
         Public ReadOnly Property CompanyLogo() As Global.System.String
             Get
                 Return CType(Me("CompanyLogo"), Global.System.String)
@@ -105,7 +105,7 @@ Namespace My
         End Property
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("Placeholder.png")> _
         Public ReadOnly Property GroupLogo() As Global.System.String
             Get
                 Return CType(Me("GroupLogo"), Global.System.String)
@@ -121,7 +121,7 @@ Namespace My
         End Property
         <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("Placeholder.png")> _
         Public ReadOnly Property GroupBanner() As Global.System.String
             Get
                 Return CType(Me("GroupBanner"), Global.System.String)
