@@ -163,8 +163,6 @@ Partial Public Class ValueWithUnits
                 If NumericUpDown1.Text = "" Then
                     Return 0
                 Else
-                    ' Mono doesn't mark every typed text as an edit, so Value alone may keep the old number.
-                    NumericUpDown1.GetType().GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(NumericUpDown1, Nothing)
                     Return Me.NumericUpDown1.Value
                 End If
             Else
@@ -511,6 +509,12 @@ Partial Public Class ValueWithUnits
             ' the first unit.
             Me.LoadUnitData()
         End If
+    End Sub
+
+    Private Sub NumericUpDown1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NumericUpDown1.KeyPress
+        ' Mono marks no typed text as an edit once the up-down has rewritten its text unchanged, so
+        ' Value and leaving the box would keep the old number.
+        GetType(System.Windows.Forms.UpDownBase).GetProperty("UserEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(NumericUpDown1, True)
     End Sub
 
     Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged

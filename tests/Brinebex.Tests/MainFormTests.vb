@@ -86,9 +86,11 @@ Public Class MainFormTests
     Public Sub ATypedValueIsTakenBySelect()
         Dim form As MainForm = MainFormHost.Window()
         SelectModels(form.CoolSelect, form.CoolDuty, 5)
-        ' Typed into the up-down's own text box, as the user types, after a selection read it.
+        ' Typed into the up-down's own text box as the user types: a key press, then the text in place of the selected one.
         Dim box As TextBox = form.CoolTD.NumericUpDown1.Controls.OfType(Of TextBox)().Single()
-        box.Text = "7"
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs("7"c)})
+        box.SelectAll()
+        box.SelectedText = "7"
         MainFormHost.Answering(Sub() form.SelectButton.PerformClick())
         Assert.Equal("7.0", box.Text)
         Assert.Equal(7.0, CDbl(form.ResultsDoc.SelectSingleNode("//requirements").Attributes("td").Value))
