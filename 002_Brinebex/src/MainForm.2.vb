@@ -580,7 +580,7 @@ Partial Public Class MainForm
           ListUtil.ScrollToValue(GlyCFanTypeList, item.Requirements("fantype"))
         End If
 
-        LoadResultsDataset(item.Xml.OuterXml)
+        LoadResultsDataset(item.Xml.OuterXml, True)
 
         If ResultsCount > 0 Then
           PopulateResultsGrid()

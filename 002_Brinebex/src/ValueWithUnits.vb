@@ -511,10 +511,13 @@ Partial Public Class ValueWithUnits
         End If
     End Sub
 
-    Private Sub NumericUpDown1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles NumericUpDown1.KeyPress
+    Private Sub NumericUpDown1_KeyPress(ByVal sender As Object, ByVal e As System.EventArgs) Handles NumericUpDown1.KeyPress, NumericUpDown1.TextChanged
         ' Mono marks no typed text as an edit once the up-down has rewritten its text unchanged, so
-        ' Value and leaving the box would keep the old number.
-        GetType(System.Windows.Forms.UpDownBase).GetProperty("UserEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(NumericUpDown1, True)
+        ' Value and leaving the box would keep the old number. Emptied text is no edit: leaving the
+        ' box keeps it empty, and DisplayValue counts it as 0.
+        If TypeOf e Is KeyPressEventArgs OrElse NumericUpDown1.Text = "" Then
+            GetType(System.Windows.Forms.UpDownBase).GetProperty("UserEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(NumericUpDown1, TypeOf e Is KeyPressEventArgs)
+        End If
     End Sub
 
     Private Sub NumericUpDown1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NumericUpDown1.ValueChanged

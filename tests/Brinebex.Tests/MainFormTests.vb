@@ -97,6 +97,26 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptiedValueStaysEmptyAndCountsAsZero()
+        Dim form As MainForm = MainFormHost.Window()
+        SelectModels(form.DryCSelect, form.DryCDuty, 500)
+        ' Fluid out emptied as the user empties it: Ctrl+A, BackSpace, then the box is left.
+        Dim updown As NumericUpDown = form.DryCFluidOut.NumericUpDown1
+        Dim box As TextBox = updown.Controls.OfType(Of TextBox)().Single()
+        For Each key As Char In {ChrW(1), ControlChars.Back}
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(key)})
+        Next
+        box.SelectAll()
+        box.SelectedText = ""
+        GetType(UpDownBase).GetMethod("OnTextBoxLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(updown, {box, EventArgs.Empty})
+        form.DryCFlowRate.Value = 30
+        MainFormHost.Answering(Sub() form.SelectButton.PerformClick())
+        Assert.Empty(MainFormHost.Captions)
+        Assert.Equal("", box.Text)
+        Assert.Equal(0.0, CDbl(form.ResultsDoc.SelectSingleNode("//requirements").Attributes("fluidout").Value))
+    End Sub
+
+    <Fact>
     Public Sub AChosenOptionIsAddedToTheTotal()
         Dim form As MainForm = MainFormHost.Window()
         SelectPrice(form)
@@ -136,6 +156,28 @@ Public Class MainFormTests
             Dim epoxy As DataManager.Option = form.OptionsGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) TryCast(r.Cells(2), DataGridViewComboBoxCell)).
                 Where(Function(c) c IsNot Nothing AndAlso c.DataSource IsNot Nothing).SelectMany(Function(c) DirectCast(c.DataSource, List(Of DataManager.Option))).Single(Function(o) o.Name = "EPOXY")
             Assert.Equal(Math.Round(list * 0.12 * 0.6, 2), epoxy.Value, 2)
+        Finally
+            discounts.DiscountSetList.SelectedValue = "LIST"
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AProjectItemShowsItsPricesAsTheyWereAdded()
+        Dim form As MainForm = MainFormHost.Window()
+        Dim discounts As DiscountsForm = Global.My.MyProject.Forms.DiscountsForm
+        discounts.DiscountSetList.SelectedValue = "NETT"
+        Try
+            SelectModels(form.CoolSelect, form.CoolDuty, 5)
+            Dim added As Double = CDbl(form.ResultsGrid.Rows(0).Cells("price").Value)
+            form.ResultsGrid.ClearSelection()
+            form.ResultsGrid.Rows(0).Selected = True
+            form.AddToProjectToolStripMenuItem.PerformClick()
+            form.CondSelect.PerformClick()
+            MainFormHost.Answering(Sub() form.TreeView.SelectedNode = form.TreeView.Nodes(0).Nodes(0))
+            Assert.Equal(added, CDbl(form.ResultsGrid.Rows(0).Cells("price").Value))
+            form.TabControl1.SelectedIndex = 2
+            form.TabControl1.SelectedIndex = 3
+            Assert.Equal(added, CDbl(form.OptionsGrid.Rows(0).Cells(form.OptionsGrid.Columns.Count - 1).Value), 2)
         Finally
             discounts.DiscountSetList.SelectedValue = "LIST"
         End Try

@@ -49,7 +49,7 @@ Public Class ReportTests
         Invoke("LoadResultsDataset", "<selection type=""cool""><requirements duty=""10"" /><schema>" &
             "<field name=""id"" data-type=""string"" shortdesc=""Id"" /><field name=""model"" data-type=""string"" shortdesc=""Model"" column=""1"" />" &
             "<field name=""capacity"" data-type=""number"" shortdesc=""Capacity"" column=""2"" /><field name=""visible"" data-type=""number"" shortdesc=""Visible"" />" &
-            "</schema><results>" & rows & "</results></selection>")
+            "</schema><results>" & rows & "</results></selection>", False)
         Invoke("PopulateResultsGrid")
         Return Member(Main, "ResultsGrid")
     End Function

@@ -176,7 +176,7 @@ Imports DRADEVOProductSelector
 
 #Region "Results Grid"
 
-        Private Sub LoadResultsDataset(ByVal xmlData As String)
+        Private Sub LoadResultsDataset(ByVal xmlData As String, Optional ByVal netPrices As Boolean = False)
             ' Cleared first so that a parse failure below leaves zero rows and DoGlycSelect skips
             ' the grid.
             ResultsDataset = Nothing
@@ -245,8 +245,9 @@ Imports DRADEVOProductSelector
                 DataManager.Default.ResultsData = ResultsDoc
 
                 Try
-                    ' A pricing failure is reported but does not discard the loaded results.
-                    UpdateResultsDatasetWithAdiabaticPrice()
+                    ' A pricing failure is reported but does not discard the loaded results. A
+                    ' project item's prices are net already: they were priced when it was added.
+                    If Not netPrices Then UpdateResultsDatasetWithAdiabaticPrice()
                 Catch ex As Exception
                     MsgBox("Error " & ex.Message & " updating result prices.")
                 End Try
