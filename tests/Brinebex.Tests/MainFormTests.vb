@@ -82,13 +82,18 @@ Public Class MainFormTests
         Return form.ResultsGrid.Rows(0).Cells("price").Value
     End Function
 
+    ''' <summary>A key pressed in the up-down's own text box, as the user presses it.</summary>
+    Private Shared Sub Press(ByVal box As TextBox, ByVal key As Char)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(key)})
+    End Sub
+
     <Fact>
     Public Sub ATypedValueIsTakenBySelect()
         Dim form As MainForm = MainFormHost.Window()
         SelectModels(form.CoolSelect, form.CoolDuty, 5)
         ' Typed into the up-down's own text box as the user types: a key press, then the text in place of the selected one.
         Dim box As TextBox = form.CoolTD.NumericUpDown1.Controls.OfType(Of TextBox)().Single()
-        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs("7"c)})
+        Press(box, "7"c)
         box.SelectAll()
         box.SelectedText = "7"
         MainFormHost.Answering(Sub() form.SelectButton.PerformClick())
@@ -104,7 +109,7 @@ Public Class MainFormTests
         Dim updown As NumericUpDown = form.DryCFluidOut.NumericUpDown1
         Dim box As TextBox = updown.Controls.OfType(Of TextBox)().Single()
         For Each key As Char In {ChrW(1), ControlChars.Back}
-            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(key)})
+            Press(box, key)
         Next
         box.SelectAll()
         box.SelectedText = ""
