@@ -33,7 +33,7 @@ Public Class CalendarUtil
         ' Measured from 1 January of the week-year. It is negative for late-December dates that
         ' belong to the next year and runs past 364 for early-January dates that belong to the
         ' previous year.
-        doy = ([date].Subtract(tempDt)).TotalDays
+        doy = ([date].Date.Subtract(tempDt)).Days
 
         ' "/" yields a Double that always lies strictly between k+0.5 and k+1.5, so rounding on
         ' assignment gives week k+1 without a tie. For example, Thursday 2 Jan 2014 has doy 1 and
@@ -70,7 +70,7 @@ Public Class CalendarUtil
         year_ = ys.Year
 
         Dim tempDt = New Date(year_, 1, 1)
-        doy = ([date].Subtract(tempDt)).TotalDays
+        doy = ([date].Date.Subtract(tempDt)).Days
 
         ' Week Number Calculation
         week = (doy - dow + 7) / 7
