@@ -189,7 +189,7 @@ Public Class DateCode
     ''' Returns False instead of throwing; on failure the ByRef argument keeps whatever value it
     ''' had.
     ''' </summary>
-    Public Function TryParse(ByVal input As String, ByRef dateCode As DateCode) As Boolean
+    Public Shared Function TryParse(ByVal input As String, ByRef dateCode As DateCode) As Boolean
         Try
             dateCode = DateCode.Parse(input)
             Return True
