@@ -37,11 +37,12 @@ Public Class Datamax
             fs.Write(Encoding.ASCII.GetBytes(footer), 0, footer.Length)
 
             ' Clean turns <STX> into character 2 and strips the ~ separators, so
-            ' "1~Y~11~000~0000~0020LOGO" is sent as "1Y110000000020LOGO".
+            ' "1~Y~11~000~0000~0020" is sent as "1Y110000000020"; the image name is appended
+            ' after cleaning so it matches the stored name exactly.
             Dim load As String = Clean("<STX>L" & vbCrLf &
                                        "D11~H20" & vbCrLf &
-                                       "1~Y~11~000~0000~0020" & bmpName & vbCrLf &
-                                       "E" & vbCrLf)
+                                       "1~Y~11~000~0000~0020").TrimEnd() & bmpName & vbCrLf &
+                                       "E" & vbCrLf
             fs.Write(Encoding.ASCII.GetBytes(load), 0, load.Length)
         End Using
 
@@ -118,7 +119,7 @@ Public Class Datamax
         ' For example: /c lpr -S host -P printer -o l "C:\a.dpl".
         Dim arguments As String = String.Format("/c lpr -S {0} -P {1} {2} ""{3}""", server, printer, If(binary, "-o l", ""), filename)
 
-        Dim proc As New Process()
+        Using proc As New Process()
         proc.StartInfo.FileName = "cmd.exe"
         proc.StartInfo.Arguments = arguments
         proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -128,8 +129,9 @@ Public Class Datamax
 
         ' A failed lpr is only written to the console; callers get no exception.
         If proc.ExitCode <> 0 Then
-            Console.WriteLine("DOS Error " & Runtime.InteropServices.Marshal.GetLastWin32Error())
+            Console.WriteLine("DOS Error " & proc.ExitCode)
         End If
+        End Using
     End Sub
 
     Private Shared Function IsSafeArgument(ByVal value As String) As Boolean
