@@ -112,6 +112,7 @@ Namespace Printing
             ' 印刷処理
             Dim p As Process
             p = New Process()
+            Using p
             p.StartInfo.FileName = "lpr"
             p.StartInfo.Arguments = Args
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
@@ -121,6 +122,7 @@ Namespace Printing
 
             ' 印刷終了まで待つ
             p.WaitForExit()
+            End Using
         End Sub
 
         ''' <summary>
@@ -148,6 +150,7 @@ Namespace Printing
             Dim fileName As String
             ' GetTempFileName creates an empty file that the FileStream below overwrites.
             fileName = System.IO.Path.GetTempFileName()
+            Try
 
             ' 文字コードをDefault（Shift JIS?）としバイト配列に変換します。
             Dim bytearr() As Byte
@@ -162,8 +165,10 @@ Namespace Printing
             ' Do not run with binary option when byte stream only ASCII character code.
             PrintFile(fileName, isBinary, server, printer)
 
+            Finally
             ' Erase file.
             File.Delete(fileName)
+            End Try
         End Sub
 
         ''' <summary>
