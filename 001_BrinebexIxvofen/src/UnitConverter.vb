@@ -219,7 +219,7 @@ Public NotInheritable Class UnitConverter
     ' The fixed table is tried before the category and base-unit route.
     result = ConvertInternal(value, fromUnit.Name, toUnit.Name)
     If Double.IsNaN(result) Then result = ConvertExternal(value, fromUnit.Name, toUnit.Name)
-    If fromUnit.ToBaseFormula <> "{0}" Then
+    If Double.IsNaN(result) AndAlso fromUnit.ToBaseFormula <> "{0}" Then
       result = ExpressionEvaluator.Evaluate(String.Format(fromUnit.ToBaseFormula, value))
       If toUnit.FromBaseFormula <> "{0}" Then
         result = ExpressionEvaluator.Evaluate(String.Format(toUnit.FromBaseFormula, result))
@@ -581,7 +581,8 @@ Public NotInheritable Class UnitConverter
 
 
     ' Without a config file, only the built-in table above is used.
-    Dim fn As String = PathUtil.LocateFile("UnitConverter.config", "~\*")
+    Dim fn As String = _ConfigFilename
+    If fn = "" Then fn = PathUtil.LocateFile("UnitConverter.config", "~\*")
 
 
     If IO.File.Exists(fn) Then

@@ -27,7 +27,7 @@ Public Class LibraryTests
         Dim saved As String = Environment.CurrentDirectory
         Dim uc As New UnitConverter
         Try
-            ' A reload finds UnitConverter.config in the current folder and applies it twice.
+            ' The reload reads the assigned UnitConverter.config from the current folder.
             Environment.CurrentDirectory = folder
             uc.ConfigFilename = "UnitConverter.config"
         Finally
