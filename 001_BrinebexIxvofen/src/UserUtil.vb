@@ -5,7 +5,7 @@ Public Class UserUtil
       'User is using Windows Authentication. Identity.Name usually returns DOMAIN\user, 
       'so strip it to get the username alone.
       Dim parts As String() = Split(My.User.Name, "\")
-      Dim username As String = parts(1)
+      Dim username As String = parts(parts.Length - 1)
       Return username
     Else
       'User is using custom authentication. Identity.Name usually returns 
