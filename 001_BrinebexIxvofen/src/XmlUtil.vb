@@ -74,19 +74,27 @@ Public Class XmlUtil
     ' @kind='a']. Nodes whose Attributes is Nothing throw below.
     result.Append(node.Name)
     If node.Attributes.Count > 0 Then
+      Dim written As Integer = 0
       result.Append("[")
       For index As Integer = 0 To node.Attributes.Count - 1
         Dim attr As System.Xml.XmlAttribute = node.Attributes(index)
-        If index > 0 Then result.Append(" and ")
+        If attr.Name = "xmlns" OrElse attr.Prefix = "xmlns" Then Continue For
+        If written > 0 Then result.Append(" and ")
+        written += 1
         result.Append("@")
         result.Append(attr.Name)
-        result.Append("='")
-        result.Append(attr.Value)
-        result.Append("'")
+        result.Append("=")
+        result.Append(XPathLiteral(attr.Value))
       Next
-      result.Append("]")
+      If written = 0 Then result.Length -= 1 Else result.Append("]")
     End If
     Return result.ToString
+  End Function
+
+  Private Shared Function XPathLiteral(ByVal value As String) As String
+    If Not value.Contains("'") Then Return "'" & value & "'"
+    If Not value.Contains("""") Then Return """" & value & """"
+    Return "concat('" & value.Replace("'", "',""'"",'") & "')"
   End Function
 
   ''' <summary>
