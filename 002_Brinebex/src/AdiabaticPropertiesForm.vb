@@ -161,11 +161,11 @@ Public Class AdiabaticPropertiesForm
 
     Private Sub Reset_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Reset_Button.Click
         With MainForm.AdiabaticHelper(MainForm.ProductType)
-            DbTemp.NumericUpDown1.Text = CStr(.DryBulb)
+            DbTemp.BaseValue = .DryBulb
             RHPercent_Leave(sender, e)
             ' Setting the preferred air-on to the dry bulb makes the OK click below disable the
             ' helper.
-            PreferredAmbient.NumericUpDown1.Text = CStr(.DryBulb)    ' Reset the PreferredAmbient to DryBulbTemp
+            PreferredAmbient.BaseValue = .DryBulb    ' Reset the PreferredAmbient to DryBulbTemp
             OK_Button_Click(sender, e)
         End With
     End Sub
