@@ -381,11 +381,12 @@ Namespace Brinebex.Ixvofen
       Dim available As Boolean = False
       Try
         ' Test if host is reachable...
-        Dim oPing As New Ping()
-        Dim oReply As PingReply = oPing.Send(host, 1000)
-        If oReply.Status = IPStatus.Success Then
-          available = True
-        End If
+        Using oPing As New Ping()
+          Dim oReply As PingReply = oPing.Send(host, 1000)
+          If oReply.Status = IPStatus.Success Then
+            available = True
+          End If
+        End Using
       Catch ex As Exception
       End Try
 
