@@ -24,7 +24,7 @@ Namespace Brinebex.Ixvofen
     Public Shared Function GetCommandLineSwitch(ByVal switchName As String) As String
       For Each param As String In Global.My.Application.CommandLineArgs
         If param.StartsWith("/") OrElse param.StartsWith("-") Then
-          Dim pieces() As String = param.Remove(0, 1).Split(":"c)
+          Dim pieces() As String = param.Remove(0, 1).Split(New Char() {":"c}, 2)
           If (pieces.Length > 1) AndAlso (pieces(0) = switchName) Then
             Return pieces(1)
           End If
