@@ -275,7 +275,15 @@ Public Class AdiabaticCalculator
 	''' <summary>
 	''' Number of rows of nozzles to install.
 	''' </summary>
-	Public Property NozzleRows As UInt32 = NozzleRowsStd
+	Public Property NozzleRows As UInt32
+		Get
+			Return If(_NozzleRows, NozzleRowsStd)
+		End Get
+		Set(value As UInt32)
+			_NozzleRows = value
+		End Set
+	End Property
+	Private _NozzleRows As UInt32?
 	''' <summary>
 	''' Number of nozzles in each nozzle row, based on length of the coil unit.
 	''' </summary>
@@ -772,7 +780,7 @@ Public Class AdiabaticCalculator
 						Return [option].Price
 					End If
 
-					Return CDbl(ExpressionEvaluator.Evaluate([option].Price & [option].Formula))
+					Return CDbl(ExpressionEvaluator.Evaluate([option].Price & [option].Formula.Replace(".", Global.My.Application.Culture.NumberFormat.NumberDecimalSeparator)))
 				End If
 			Next
 		End Function
