@@ -398,7 +398,7 @@ Public Class LookupTable(Of TValue)
             Else
                 _ColumnKeyType = KeyType.String
             End If
-            For k = 2 To UBound(_strArrGrid, 1) - 1
+            For k = 2 To UBound(_strArrGrid, 1)
                 If CompareValues(_strArrGrid(k, 0), _strArrGrid(k - 1, 0), _ColumnKeyType) <> 1 Then
                     Throw New Exception("Column keys are not in ascending sequence at column " & k)
                 End If
@@ -410,7 +410,7 @@ Public Class LookupTable(Of TValue)
                 _RowKeyType = KeyType.String
             End If
 
-            For i = 2 To UBound(_strArrGrid, 2) - 1
+            For i = 2 To UBound(_strArrGrid, 2)
                 If _strArrGrid(0, i).Contains("[") Then
                     i = i + 2
                 End If
@@ -543,7 +543,7 @@ Public Class LookupTable(Of TValue)
             End Select
         Next
         ' With Match, any key that falls between two columns is an error.
-        If Match.Low <> Match.High And _ColumnMethod = LookupMethod.Match Then
+        If (Match.Low <> Match.High And _ColumnMethod = LookupMethod.Match) Or Match.Low = -1 Then
             Throw New Exception("The column key cannot be matched: " & _ColumnKey)
         End If
         GetColumnMatch = Match
@@ -607,7 +607,7 @@ Public Class LookupTable(Of TValue)
                     Exit For
             End Select
         Next
-        If Match.Low <> Match.High And _RowMethod = LookupMethod.Match Then
+        If (Match.Low <> Match.High And _RowMethod = LookupMethod.Match) Or Match.Low = -1 Then
             Throw New Exception("The row key cannot be matched: " & _RowKey)
         End If
         GetRowMatch = Match
@@ -634,8 +634,8 @@ Public Class LookupTable(Of TValue)
         For i = 0 To _Pages.Count - 1
             Select Case CompareValues(_Pages(i).Value, _PageKey, _PageKeyType)
                 Case Is < 1
-                    If i < UBound(_strArrGrid, 2) Then
-                        PageNextKey = _strArrGrid(0, i + 1)
+                    If i < _Pages.Count - 1 Then
+                        PageNextKey = _Pages(i + 1).Value
                     Else
                         PageNextKey = Nothing
                     End If
@@ -671,7 +671,7 @@ Public Class LookupTable(Of TValue)
                     Exit For
             End Select
         Next
-        If Match.Low <> Match.High And _PageMethod = LookupMethod.Match Then
+        If (Match.Low <> Match.High And _PageMethod = LookupMethod.Match) Or Match.Low = -1 Then
             Throw New Exception("The Page key cannot be matched: " & _PageKey)
         End If
         GetPageMatch = Match
@@ -699,7 +699,7 @@ Public Class LookupTable(Of TValue)
                 _Table = objSR.ReadToEnd
                 objSR.Close()
             End If
-            Rows = _Table.Split(Environment.NewLine)
+            Rows = _Table.Split(vbLf)
 
         ElseIf _Data IsNot Nothing Then
             _Table = _Data
@@ -716,6 +716,7 @@ Public Class LookupTable(Of TValue)
         ' Layout: _strArrGrid(0, r) is the row key of row r, _strArrGrid(c, 0) is the column key
         ' of column c, and (0, 0) is the corner cell.
         ReDim _strArrGrid(colCount, rowCount)
+        _DataValueType = KeyType.Numeric
 
         For j = 0 To rowCount
             arrData = Rows(j).Split(vbTab)
@@ -729,7 +730,7 @@ Public Class LookupTable(Of TValue)
             ' The first line fixes the column count: a later line with fewer tab fields throws
             ' here, and extra fields are dropped.
             For k = 0 To colCount
-                ' Cells are trimmed, so spaces or a line feed left over from the line split do not
+                ' Cells are trimmed, so spaces or a carriage return left over from the line split do not
                 ' end up in keys or values.
                 dataItem = arrData(k).Trim
                 _strArrGrid(k, j) = dataItem
