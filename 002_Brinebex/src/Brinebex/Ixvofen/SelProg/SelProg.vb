@@ -142,7 +142,7 @@ Namespace Brinebex.Ixvofen.SelProg
             End Get
             Set(ByVal value As Object)
                 ' Equals also compares types, so Integer 5 replacing Double 5 counts as a change.
-                If _Value Is Nothing OrElse Not value.Equals(_Value) Then
+                If _Value Is Nothing OrElse Not Object.Equals(value, _Value) Then
                     _Value = value
                     ValueChanged()
                 End If
