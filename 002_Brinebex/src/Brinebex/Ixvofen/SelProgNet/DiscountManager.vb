@@ -131,8 +131,10 @@ Public Class DiscountManager
     Protected Function GetNettPrice(ByVal custGroup As String, ByVal custAcct As String, ByVal productType As String, ByVal range As String, ByVal partNumber As String, ByVal grossPrice As Double) As Double
         Dim result As Double = grossPrice
         Try
+            Dim setName As String = custGroup
+            If Me.SelectedIndex >= 0 Then setName = Me.SelectedItem.Name
             Dim dsNode As XmlNode = _Xml.SelectSingleNode( _
-                String.Format("//DiscountSet[@name='{0}']", custGroup) _
+                String.Format("//DiscountSet[@name='{0}']", setName) _
                 )
             If dsNode IsNot Nothing Then
                 Dim discNode As XmlNode = dsNode.SelectSingleNode( _
@@ -147,7 +149,7 @@ Public Class DiscountManager
                 If discNode IsNot Nothing Then
                     Dim v As String = discNode.Attributes("multiplier").Value
                     Dim m As Double = Double.NaN
-                    Double.TryParse(v, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, m)
+                    If Not Double.TryParse(v, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, m) Then m = Double.NaN
                     If Not Double.IsNaN(m) Then
                         result = grossPrice * m
                     End If
