@@ -126,7 +126,10 @@ Public Class ProjectItem
             UpdateCollections()
             Exit Sub
         End If
-        If name = "" Then name = "Item 1"
+        If name = "" Then
+            name = "Item 1"
+            makeUnique = True
+        End If
         _Name = EnsureUniqueName(name, project, makeUnique)
 
         _Project = project
