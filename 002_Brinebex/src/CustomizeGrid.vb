@@ -80,8 +80,13 @@ Public Class CustomizeGrid
     End Sub
 
     Private Sub AdvancedEdit_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles AdvancedEdit.LinkClicked
-        ' Notepad edits are not reloaded here, so pressing OK afterwards overwrites them with the
-        ' in-memory copy.
-        System.Diagnostics.Process.Start("notepad.exe", Template)
+        ' Notepad edits are reloaded once Notepad closes, so pressing OK afterwards keeps them.
+        Using editor As System.Diagnostics.Process = System.Diagnostics.Process.Start("notepad.exe", Template)
+            If editor IsNot Nothing Then editor.WaitForExit()
+        End Using
+        _Xml = New System.Xml.XmlDataDocument()
+        Xml.DataSet.InferXmlSchema(Template, Nothing)
+        Xml.Load(Template)
+        DataGridView1.DataSource = _Xml.DataSet.Tables("field")
     End Sub
 End Class
