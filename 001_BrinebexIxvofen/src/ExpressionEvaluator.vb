@@ -368,6 +368,7 @@ Public Class ExpressionEvaluator
                 If Not String.IsNullOrEmpty(CStr(Operand)) Then
                     If Operand(0) = "(" Then
                         Operand = EvaluateInternal(Mid(CStr(Operand), 2, Len(Operand) - 2))
+                        Exit Select
                     End If
                     If Not Operand(0) = "+" AndAlso Not Operand(0) = "=" Then
                         Exit Select
