@@ -85,7 +85,7 @@ Public Class DataGridViewTextCheckBoxCell
             ' Selected cells use the selection fore color so the label stays readable on the
             ' selection background.
             If Selected = True Then
-                ColorKey = Style.SelectionForeColor
+                ColorKey = cellStyle.SelectionForeColor
             End If
 
             TextRenderer.DrawText(Graphics, Text, _
