@@ -92,12 +92,20 @@ Public Class DiagnosticsForm
             doc.XmlResolver = Nothing
             ' The query runs on the text currently shown, so a second query narrows the previous
             ' result.
-            doc.LoadXml(dataText.Text)
+            Dim context As XmlNode = doc
+            Try
+                doc.LoadXml(dataText.Text)
+            Catch xe As XmlException
+                ' A narrowed result may hold several top-level nodes, so it is read as a fragment.
+                Dim frag As XmlDocumentFragment = doc.CreateDocumentFragment()
+                frag.InnerXml = dataText.Text
+                context = frag
+            End Try
 
             Dim ns As XmlNamespaceManager = New XmlNamespaceManager(doc.NameTable)
             ns.AddNamespace("def", "")
             Dim sb As New StringBuilder
-            Dim nodes As XmlNodeList = doc.SelectNodes(XpathExpression.Text, ns)
+            Dim nodes As XmlNodeList = context.SelectNodes(XpathExpression.Text, ns)
             For Each n As XmlNode In nodes
                 If sb.Length > 0 Then sb.AppendLine()
                 sb.AppendLine(n.OuterXml)
