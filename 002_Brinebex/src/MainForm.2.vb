@@ -302,9 +302,9 @@ Partial Public Class MainForm
     If SaveProjectQuery() = System.Windows.Forms.DialogResult.Abort Then
       ' Abort from the save prompt keeps the form open.
       e.Cancel = True
+    Else
+      Updater.AbortCheckForUpdates()
     End If
-
-    Updater.AbortCheckForUpdates()
   End Sub
 
   Private Sub _FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
