@@ -172,11 +172,11 @@ Partial Public Class MainForm
                             Dim PhysicalQuantity As New Brinebex.Ixvofen.SelProg.Variable(rowName, node.Attributes("unitcategory").Value)
                             ' The stored number is a base value shown in the unit of
                             ' SpecificationGridUnitSystem. The units cell gets that unit's symbol
-                            ' even when the value is empty. Double.Parse here uses the current
-                            ' culture.
+                            ' even when the value is empty. A string value is converted here with
+                            ' the invariant culture.
                             PhysicalQuantity.Unit = PhysicalQuantity.UnitCategory.UnitBySystem(SpecificationGridUnitSystem)
                             If Not String.IsNullOrEmpty(cell.Value) Then
-                                PhysicalQuantity.BaseValue = Double.Parse(cell.Value)
+                                PhysicalQuantity.BaseValue = Convert.ToDouble(cell.Value, CultureInfo.InvariantCulture)
                                 cell.Value = PhysicalQuantity.ToString("V")
                             End If
                             ViewRows(newrow).Cells(2).Value = PhysicalQuantity.Unit.Symbol
