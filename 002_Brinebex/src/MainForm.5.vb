@@ -240,6 +240,7 @@ Partial Public Class MainForm
                 OptionGridTotalRow = .Rows.Count - 1
                 For col_x = OptionGridFixedColumnCount To .Columns.Count - 1
                     .Rows(OptionGridTotalRow).Cells(col_x).Value = .Rows(OptionGridPriceRow).Cells(col_x).Value
+                    RecalculateOptionsColumnTotals(New DataGridViewCellEventArgs(col_x, OptionGridPriceRow + 1))
                 Next
             Else
                 .Rows.RemoveAt(.Rows.Count - 1)
