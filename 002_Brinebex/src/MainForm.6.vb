@@ -246,7 +246,7 @@ Partial Public Class MainForm
                         value = cell.Tag
                     End If
                 End If
-                If String.IsNullOrEmpty(value) AndAlso row.Row.Table.Columns.Contains("sectionspercoil") Then
+                If String.IsNullOrEmpty(value) AndAlso row.Row.Table.Columns.Contains("sectionspercoil") AndAlso Not IsDBNull(row.Item("sectionspercoil")) Then
                     value = row.Item("sectionspercoil")
                 End If
                 If String.IsNullOrEmpty(value) AndAlso row.Row.Table.Columns.Contains("sections") Then
@@ -343,6 +343,7 @@ Partial Public Class MainForm
             MruList.Add(filename)
             Return Windows.Forms.DialogResult.OK
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Open Project")
             Return Windows.Forms.DialogResult.Abort
         End Try
     End Function
