@@ -141,6 +141,7 @@ Partial Public Class MainForm
 
   Private Sub SmallerTextToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SmallerTextToolStripMenuItem.Click
     Dim font As System.Drawing.Font = Me.Font
+    If font.Size - 1 <= 0 Then Return
     Me.ToolStripContainer.Hide()
     Me.Font = New System.Drawing.Font(font.FontFamily, font.Size - 1, font.Style)
     Me.ToolStripContainer.Show()
@@ -284,7 +285,9 @@ Partial Public Class MainForm
       With DirectCast(Me.ResultsGrid.Tag, DataGridViewState)
         ' Uses the hit test stored by the last mouse down, which is the right click on the header
         ' that opened this menu.
-        Me.ResultsGrid.Columns(.HitTestInfo.ColumnIndex).Visible = False
+        If .HitTestInfo.ColumnIndex >= 0 Then
+          Me.ResultsGrid.Columns(.HitTestInfo.ColumnIndex).Visible = False
+        End If
       End With
     End If
 
