@@ -585,8 +585,8 @@ Partial Class MainForm
         'CondLayoutPanel
         '
         resources.ApplyResources(Me.CondLayoutPanel, "CondLayoutPanel")
-        Me.CondLayoutPanel.Controls.Add(Me.CondConnUnitSystemBox, 2, 4)
-        Me.CondLayoutPanel.Controls.Add(Me.CondSupplyBox, 1, 4)
+        Me.CondLayoutPanel.Controls.Add(Me.CondConnUnitSystemBox, 4, 4)
+        Me.CondLayoutPanel.Controls.Add(Me.CondSupplyBox, 2, 4)
         Me.CondLayoutPanel.Controls.Add(Me.CondAltitudeBox, 0, 4)
         Me.CondLayoutPanel.Controls.Add(Me.CondTDBox, 0, 2)
         Me.CondLayoutPanel.Controls.Add(Me.CondMaterialBox, 0, 3)
