@@ -1272,7 +1272,7 @@ Public Class PdfProducer
             para2.AddText(CType(MainForm.GlyCFlowRate.ToString(), String))
 
             para3.AddText("Orientation: ")
-            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedIndex.ToString(), String))
+            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedItem.ToString(), String))
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
@@ -1735,12 +1735,13 @@ Public Class PdfProducer
         Dim renderer As DocumentRenderer = RendererOf(mig)
         Try
             ' A grid without columns gets one table column here so the document can still be laid
-            ' out. A layout error is shown in a message box and processing continues.
+            ' out. A layout error is shown in a message box and this grid's rendering ends.
             If table.Columns.Count = 0 Then table.AddColumn()
             renderer.PrepareDocument()
         Catch ex As Exception
             MsgBox("Unable to create PDF document: " & vbCrLf & ex.Message)
-
+            gfx.Dispose()
+            Return
         End Try
 
         Dim pageCount As Integer = renderer.FormattedDocument.PageCount
@@ -2070,7 +2071,7 @@ Public Class PdfProducer
             para2.AddText(CType(MainForm.GlyCFlowRate.ToString(), String))
 
             para3.AddText("Orientation: ")
-            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedIndex.ToString(), String))
+            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedItem.ToString(), String))
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
@@ -2217,7 +2218,7 @@ Public Class PdfProducer
                     replacement = MainForm.CurrentProject.Customer.Name
             End Select
             result.Insert(match.Index + delta, replacement)
-            delta += replacement.Length - match.Length
+            delta += If(replacement, String.Empty).Length - match.Length
         Next
         Return result.ToString
     End Function
