@@ -41,8 +41,8 @@ Partial Public NotInheritable Class SplashScreen1
         If String.IsNullOrEmpty(at) Then at = "{0} Product Selector{1}"
         Dim t As String = ""
         Dim T_Translated As String = Translator.Default.Translate(at)
-        at = String.Format(at, My.Settings.BrandName, My.Settings.BrandSuffix)
         t = String.Format(at, My.Settings.BrandName, "")
+        at = String.Format(at, My.Settings.BrandName, My.Settings.BrandSuffix)
         T_Translated = String.Format(T_Translated, My.Settings.BrandName, My.Settings.BrandSuffix)
         ' The formatted title, including the suffix, is used both to open the installer data and
         ' to strip the product name from its comments.
