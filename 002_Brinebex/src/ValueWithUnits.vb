@@ -86,10 +86,10 @@ Partial Public Class ValueWithUnits
                     ' _Category must be set before LoadUnitData, which looks up the category
                     ' through UnitCategory.
                     _Category = c
-                    LoadUnitData()
                     ' _OldUnit is cleared so the next ChangeDisplayValue treats the new category's
                     ' first unit as the source, not a unit from the previous category.
                     _OldUnit = ""
+                    LoadUnitData()
                     ChangeDisplayValue()
                 End If
             Next
@@ -188,7 +188,7 @@ Partial Public Class ValueWithUnits
     <Description("The current value in display units including the unit symbol in localized form.")> _
     Public ReadOnly Property DisplayText() As String
         Get
-            Return String.Format(My.Application.Culture, Me.DisplayUnit.FormatString, Me.DisplayValue)
+            Return String.Format(My.Application.Culture, Replace(Me.DisplayUnit.FormatString, "?", Me.NumericUpDown1.DecimalPlaces, , , CompareMethod.Text), Me.DisplayValue, Me.DisplayUnit.Symbol)
         End Get
     End Property
 
@@ -282,9 +282,10 @@ Partial Public Class ValueWithUnits
     End Sub
 
     Protected Sub SetDisplayValue(ByVal displayValue As Double)
+        Dim oldValue As Decimal = Me.NumericUpDown1.Value
         Me.NumericUpDown1.Value = displayValue
         Me.TextBox1.Text = String.Format(My.Application.Culture, "{0:N" & Me.NumericUpDown1.DecimalPlaces & "}", displayValue)
-        OnValueChanged()
+        If Me.NumericUpDown1.Value = oldValue Then OnValueChanged()
     End Sub
 
     Protected Sub SetDisplayValue(ByVal displayValue As Double, ByVal unit As String)
@@ -329,9 +330,11 @@ Partial Public Class ValueWithUnits
         Me.Refresh()
     End Sub
 
+    Private _UnitChanging As Boolean
+
     Protected Sub OnDisplayUnitChanged()
         ' Only the public events are silenced. Unit syncing and conversion still run.
-        If Not SuppressEvents Then
+        If Not SuppressEvents AndAlso Not _UnitChanging Then
             RaiseEvent DisplayUnitChanged(Me, EventArgs.Empty)
         End If
     End Sub
@@ -388,8 +391,13 @@ Partial Public Class ValueWithUnits
         ' The menu item is matched to the combo item by position. LoadUnitData fills both from
         ' AllUnits in the same order. Selecting the combo item also runs
         ' ComboBox1_SelectedIndexChanged.
-        Me.ComboBox1.SelectedItem = ComboBox1.Items(e.ClickedItem.Owner.Items.IndexOf(e.ClickedItem))
-        Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
+        _UnitChanging = True
+        Try
+            Me.ComboBox1.SelectedItem = ComboBox1.Items(e.ClickedItem.Owner.Items.IndexOf(e.ClickedItem))
+            Me.DomainUpDown1.SelectedItem = Me.ComboBox1.SelectedItem
+        Finally
+            _UnitChanging = False
+        End Try
         ChangeDisplayValue()
         OnDisplayUnitChanged()
     End Sub
@@ -447,8 +455,11 @@ Partial Public Class ValueWithUnits
         ' display unit is the source, so the conversion below leaves the number as it is.
         If String.IsNullOrEmpty(_OldUnit) Then _OldUnit = Me.DisplayUnit.Symbol
         Dim myValue As Decimal
+        Dim sourceValue As Double = NumericUpDown1.Value
+        Dim typedValue As Double
+        If ValueStyle = ValueControlType.TextBox AndAlso Double.TryParse(TextBox1.Text, typedValue) Then sourceValue = typedValue
         Try
-            myValue = CDec(UnitConverter.Convert(NumericUpDown1.Value, _OldUnit, DisplayUnit.Symbol))
+            myValue = CDec(UnitConverter.Convert(sourceValue, _OldUnit, DisplayUnit.Symbol))
             ' This runs before the new unit's limits are applied. A converted value outside the
             ' current Minimum/Maximum throws, the message box reports it, and the number stays in
             ' the old unit.
