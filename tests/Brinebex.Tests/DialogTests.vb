@@ -76,6 +76,7 @@ Public Class DialogTests
     Public Sub P14_DiscountSetAndMultiplierGiveTheNetPrice()
         Dim discounts As New DiscountManager With {.ProductType = "cond", .Multiplier = 0.9, .CustAcct = "10001"}
         Assert.Equal("NETT", discounts.SelectedItem.Name)
+        Assert.Equal(6966.0, discounts.NettPrice("CDX", 12900))
         discounts.CustGroup = "NETT"
         Assert.Equal(6966.0, discounts.NettPrice("CDX", 12900))
         discounts.CustGroup = "LIST"

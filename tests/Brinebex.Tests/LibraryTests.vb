@@ -101,6 +101,9 @@ Public Class LibraryTests
         Assert.Equal(201401, CalendarUtil.GetISOWeek(New Date(2013, 12, 30)))
         Assert.Equal(201413, CalendarUtil.GetICGWeek(New Date(2014, 3, 28)))
         Assert.Equal(201403, CalendarUtil.GetICGPeriod(New Date(2014, 3, 28)))
+        ' A time of day counts as its date: an evening in a year that starts on a Friday.
+        Assert.Equal(202101, CalendarUtil.GetICGWeek(New Date(2021, 1, 8, 18, 0, 0)))
+        Assert.Equal(202101, CalendarUtil.GetISOWeek(New Date(2021, 1, 10, 18, 0, 0)))
     End Sub
 
     <Fact>

@@ -132,6 +132,8 @@ Public Class MainFormTests
         Dim cells = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) TryCast(r.Cells(column), DataGridViewComboBoxCell)).Where(Function(c) c IsNot Nothing AndAlso c.DataSource IsNot Nothing).ToList()
         Dim cell As DataGridViewComboBoxCell = cells(0)
         Dim others As Double = cells.Skip(1).Sum(Function(c) DirectCast(c.Value, DataManager.Option).Value)
+        ' The options first offered are in the total before any is chosen.
+        Assert.Equal(CDbl(grid.Rows(0).Cells(column).Value) + others + DirectCast(cell.Value, DataManager.Option).Value, CDbl(grid.Rows(grid.Rows.Count - 1).Cells(column).Value), 2)
         Dim chosen As DataManager.Option = cell.DataSource(1)
         ' Chosen from the cell's drop-down, as the user chooses it; moving the mouse off the cell ends the edit.
         grid.CurrentCell = cell
