@@ -1013,7 +1013,7 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.CoolDuty.ToString(), String))
+            para1.AddText(MainForm.CoolDuty.ToString())
             para1.AddText("   (")
             If MainForm.CoolGrossOption.Checked Then
                 para1.AddText("Gross")
@@ -1024,16 +1024,16 @@ Public Class PdfProducer
             para1.AddText(")")
 
             para3.AddText("Refrigerant: ")
-            para3.AddText(CType(MainForm.CoolRefrigerantList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolRefrigerantList.SelectedItem.ToString())
             para3.AddText("   (")
-            para3.AddText(CType(MainForm.CoolCirculationList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolCirculationList.SelectedItem.ToString())
             para3.AddText(")")
 
             para1 = row1.Cells(0).AddParagraph()
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Temperature Difference: ")
-            para1.AddText(CType(MainForm.CoolTD.ToString(), String))
+            para1.AddText(MainForm.CoolTD.ToString())
             para1.AddText("   (")
             If MainForm.CoolDT1.Checked Then
                 para1.AddText("DT1")
@@ -1053,38 +1053,38 @@ Public Class PdfProducer
             para1.AddText(")")
 
             para3.AddText("Evaporating Temperature: ")
-            para3.AddText(CType(MainForm.CoolEvapTemp.ToString(), String))
+            para3.AddText(MainForm.CoolEvapTemp.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.CoolMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CoolMaterialList.SelectedItem.ToString())
             para2.AddText("Orientation: ")
-            para2.AddText(CType(MainForm.CoolOrientationList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CoolOrientationList.SelectedItem.ToString())
 
             para3.AddText("Defrost: ")
-            para3.AddText(CType(MainForm.CoolDefrostList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolDefrostList.SelectedItem.ToString())
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Spacing: ")
-            para1.AddText(CType(MainForm.CoolFPIList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CoolFPIList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.CoolSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CoolSupplyList.SelectedItem.ToString())
 
             para3.AddText("Fan Type: ")
-            para3.AddText(CType(MainForm.CoolFanTypeList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolFanTypeList.SelectedItem.ToString())
 
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '----------------------------------
 
@@ -1095,20 +1095,20 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.CondDuty.ToString(), String))
+            para1.AddText(MainForm.CondDuty.ToString())
 
             para2.AddText("Refrigerant: ")
-            para2.AddText(CType(MainForm.CondRefrigerantList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CondRefrigerantList.SelectedItem.ToString())
 
             para3.AddText("Ambient Temperature: ")
-            para3.AddText(CType(MainForm.CondAmbient.ToString(), String))
+            para3.AddText(MainForm.CondAmbient.ToString())
 
 
             para1 = row1.Cells(0).AddParagraph()
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Temperature Difference: ")
-            para1.AddText(CType(MainForm.CondTD.ToString(), String))
+            para1.AddText(MainForm.CondTD.ToString())
 
             para1.AddText(" ")
             If MainForm.CondDewPoint.Checked Then
@@ -1120,16 +1120,16 @@ Public Class PdfProducer
 
 
             para3.AddText("Required Noise: ")
-            para3.AddText(CType(MainForm.CondNoise.ToString(), String))
+            para3.AddText(MainForm.CondNoise.ToString())
             para3.AddText("  dB(A) at  ")
-            para3.AddText(CType(MainForm.CondDistance.ToString(), String))
+            para3.AddText(MainForm.CondDistance.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.CondMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CondMaterialList.SelectedItem.ToString())
             para2.AddText("Orientation: ")
             If MainForm.CondHoriButton.Checked Then
                 para2.AddText("Horizontal")
@@ -1148,16 +1148,16 @@ Public Class PdfProducer
             para2 = row3.Cells(1).AddParagraph()
 
             para1.AddText("Altitude: ")
-            para1.AddText(CType(MainForm.CondAltitude.ToString(), String))
+            para1.AddText(MainForm.CondAltitude.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.CondSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CondSupplyList.SelectedItem.ToString())
 
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '---------------Cond-------------------
 
@@ -1168,10 +1168,10 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.DryCDuty.ToString(), String))
+            para1.AddText(MainForm.DryCDuty.ToString())
 
             para2.AddText("Ambient Temperature: ")
-            para2.AddText(CType(MainForm.DryCAmbient.ToString(), String))
+            para2.AddText(MainForm.DryCAmbient.ToString())
 
             para3.AddText("Fluid In: ")
             para3.AddText(CType(MainForm.DryCFluidIn.Value, String))
@@ -1187,20 +1187,20 @@ Public Class PdfProducer
             If MainForm.DryCPercent.DisplayValue > 0 Then
                 para1.AddText(MainForm.DryCPercent.ToString() & " ")
             End If
-            para1.AddText(CType(MainForm.DryCFluidList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.DryCFluidList.SelectedItem.ToString())
 
             para3.AddText("Required Noise: ")
-            para3.AddText(CType(MainForm.DryCNoise.ToString(), String))
+            para3.AddText(MainForm.DryCNoise.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Pressure Drop: ")
-            para1.AddText(CType(MainForm.DryCPressureDrop.ToString(), String))
+            para1.AddText(MainForm.DryCPressureDrop.ToString())
 
             para2.AddText("Flow Rate: ")
-            para2.AddText(CType(MainForm.DryCFlowRate.ToString(), String))
+            para2.AddText(MainForm.DryCFlowRate.ToString())
 
             para3.AddText("Orientation: ")
             If MainForm.DryCHoriButton.Checked Then
@@ -1215,18 +1215,18 @@ Public Class PdfProducer
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.DryCMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.DryCMaterialList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.DryCSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.DryCSupplyList.SelectedItem.ToString())
 
             para3.AddText("Altitude: ")
-            para3.AddText(CType(MainForm.DryCAltitude.ToString(), String))
+            para3.AddText(MainForm.DryCAltitude.ToString())
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType).ToString(), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType).ToString())
 
         End If
 
@@ -1238,10 +1238,10 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.GlyCDuty.ToString(), String))
+            para1.AddText(MainForm.GlyCDuty.ToString())
 
             para2.AddText("Ambient Temperature: ")
-            para2.AddText(CType(MainForm.GlyCAmbient.ToString(), String))
+            para2.AddText(MainForm.GlyCAmbient.ToString())
 
             para3.AddText("Fluid In: ")
             para3.AddText(CType(MainForm.GlyCFluidIn.Value, String))
@@ -1256,7 +1256,7 @@ Public Class PdfProducer
             If MainForm.GlyCPercent.DisplayValue > 0 Then
                 para1.AddText(MainForm.GlyCPercent.ToString() & " ")
             End If
-            para1.AddText(CType(MainForm.GlyCFluidList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.GlyCFluidList.SelectedItem.ToString())
 
             ' Printed as fixed text for this product type, whatever the inputs.
             para3.AddText("S.H.R.: 0.75")
@@ -1266,31 +1266,31 @@ Public Class PdfProducer
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Pressure Drop: ")
-            para1.AddText(CType(MainForm.GlyCPressureDrop.ToString(), String))
+            para1.AddText(MainForm.GlyCPressureDrop.ToString())
 
             para2.AddText("Flow Rate: ")
-            para2.AddText(CType(MainForm.GlyCFlowRate.ToString(), String))
+            para2.AddText(MainForm.GlyCFlowRate.ToString())
 
             para3.AddText("Orientation: ")
-            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.GlyCOrientationList.SelectedItem.ToString())
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.GlyCMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.GlyCMaterialList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.GlyCSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.GlyCSupplyList.SelectedItem.ToString())
 
             para3.AddText("Fin Spacing: ")
-            para3.AddText(CType(MainForm.GlyCFPIList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.GlyCFPIList.SelectedItem.ToString())
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '---------------Glyc-------------------
 
@@ -1820,7 +1820,7 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.CoolDuty.ToString(), String))
+            para1.AddText(MainForm.CoolDuty.ToString())
             para1.AddText("   (")
             If MainForm.CoolGrossOption.Checked Then
                 para1.AddText("Gross")
@@ -1831,16 +1831,16 @@ Public Class PdfProducer
             para1.AddText(")")
 
             para3.AddText("Refrigerant: ")
-            para3.AddText(CType(MainForm.CoolRefrigerantList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolRefrigerantList.SelectedItem.ToString())
             para3.AddText("   (")
-            para3.AddText(CType(MainForm.CoolCirculationList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolCirculationList.SelectedItem.ToString())
             para3.AddText(")")
 
             para1 = row1.Cells(0).AddParagraph()
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Temperature Difference: ")
-            para1.AddText(CType(MainForm.CoolTD.ToString(), String))
+            para1.AddText(MainForm.CoolTD.ToString())
             para1.AddText("   (")
             If MainForm.CoolDT1.Checked Then
                 para1.AddText("DT1")
@@ -1860,38 +1860,38 @@ Public Class PdfProducer
             para1.AddText(")")
 
             para3.AddText("Evaporating Temperature: ")
-            para3.AddText(CType(MainForm.CoolEvapTemp.ToString(), String))
+            para3.AddText(MainForm.CoolEvapTemp.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.CoolMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CoolMaterialList.SelectedItem.ToString())
             para2.AddText("Orientation: ")
-            para2.AddText(CType(MainForm.CoolOrientationList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CoolOrientationList.SelectedItem.ToString())
 
             para3.AddText("Defrost: ")
-            para3.AddText(CType(MainForm.CoolDefrostList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolDefrostList.SelectedItem.ToString())
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Spacing: ")
-            para1.AddText(CType(MainForm.CoolFPIList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CoolFPIList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.CoolSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CoolSupplyList.SelectedItem.ToString())
 
             para3.AddText("Fan Type: ")
-            para3.AddText(CType(MainForm.CoolFanTypeList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.CoolFanTypeList.SelectedItem.ToString())
 
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '----------------------------------
 
@@ -1902,20 +1902,20 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.CondDuty.ToString(), String))
+            para1.AddText(MainForm.CondDuty.ToString())
 
             para2.AddText("Refrigerant: ")
-            para2.AddText(CType(MainForm.CondRefrigerantList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CondRefrigerantList.SelectedItem.ToString())
 
             para3.AddText("Ambient Temperature: ")
-            para3.AddText(CType(MainForm.CondAmbient.ToString(), String))
+            para3.AddText(MainForm.CondAmbient.ToString())
 
 
             para1 = row1.Cells(0).AddParagraph()
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Temperature Difference: ")
-            para1.AddText(CType(MainForm.CondTD.ToString(), String))
+            para1.AddText(MainForm.CondTD.ToString())
 
             para1.AddText(" ")
             If MainForm.CondDewPoint.Checked Then
@@ -1927,16 +1927,16 @@ Public Class PdfProducer
 
 
             para3.AddText("Required Noise: ")
-            para3.AddText(CType(MainForm.CondNoise.ToString(), String))
+            para3.AddText(MainForm.CondNoise.ToString())
             para3.AddText("  dB(A) at  ")
-            para3.AddText(CType(MainForm.CondDistance.ToString(), String))
+            para3.AddText(MainForm.CondDistance.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.CondMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.CondMaterialList.SelectedItem.ToString())
             para2.AddText("Orientation: ")
             If MainForm.CondHoriButton.Checked Then
                 para2.AddText("Horizontal")
@@ -1955,16 +1955,16 @@ Public Class PdfProducer
             para2 = row3.Cells(1).AddParagraph()
 
             para1.AddText("Altitude: ")
-            para1.AddText(CType(MainForm.CondAltitude.ToString(), String))
+            para1.AddText(MainForm.CondAltitude.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.CondSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.CondSupplyList.SelectedItem.ToString())
 
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '---------------Cond-------------------
 
@@ -1975,10 +1975,10 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.DryCDuty.ToString(), String))
+            para1.AddText(MainForm.DryCDuty.ToString())
 
             para2.AddText("Ambient Temperature: ")
-            para2.AddText(CType(MainForm.DryCAmbient.ToString(), String))
+            para2.AddText(MainForm.DryCAmbient.ToString())
 
             para3.AddText("Fluid In: ")
             para3.AddText(CType(MainForm.DryCFluidIn.Value, String))
@@ -1990,20 +1990,20 @@ Public Class PdfProducer
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Fluid: ")
-            para1.AddText(CType(MainForm.DryCFluidList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.DryCFluidList.SelectedItem.ToString())
 
             para3.AddText("Required Noise: ")
-            para3.AddText(CType(MainForm.DryCNoise.ToString(), String))
+            para3.AddText(MainForm.DryCNoise.ToString())
 
             para1 = row2.Cells(0).AddParagraph()
             para2 = row2.Cells(1).AddParagraph()
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Pressure Drop: ")
-            para1.AddText(CType(MainForm.DryCPressureDrop.ToString(), String))
+            para1.AddText(MainForm.DryCPressureDrop.ToString())
 
             para2.AddText("Flow Rate: ")
-            para2.AddText(CType(MainForm.DryCFlowRate.ToString(), String))
+            para2.AddText(MainForm.DryCFlowRate.ToString())
 
             para3.AddText("Orientation: ")
             If MainForm.DryCHoriButton.Checked Then
@@ -2018,18 +2018,18 @@ Public Class PdfProducer
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.DryCMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.DryCMaterialList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.DryCSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.DryCSupplyList.SelectedItem.ToString())
 
             para3.AddText("Altitude: ")
-            para3.AddText(CType(MainForm.DryCAltitude.ToString(), String))
+            para3.AddText(MainForm.DryCAltitude.ToString())
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType).ToString(), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType).ToString())
 
         End If
 
@@ -2040,10 +2040,10 @@ Public Class PdfProducer
             para3 = row_.Cells(2).AddParagraph()
 
             para1.AddText("Duty: ")
-            para1.AddText(CType(MainForm.GlyCDuty.ToString(), String))
+            para1.AddText(MainForm.GlyCDuty.ToString())
 
             para2.AddText("Ambient Temperature: ")
-            para2.AddText(CType(MainForm.GlyCAmbient.ToString(), String))
+            para2.AddText(MainForm.GlyCAmbient.ToString())
 
             para3.AddText("Fluid In: ")
             para3.AddText(CType(MainForm.GlyCFluidIn.Value, String))
@@ -2055,7 +2055,7 @@ Public Class PdfProducer
             para3 = row1.Cells(2).AddParagraph()
 
             para1.AddText("Fluid: ")
-            para1.AddText(CType(MainForm.GlyCFluidList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.GlyCFluidList.SelectedItem.ToString())
 
             ' Printed as fixed text for this product type, whatever the inputs.
             para3.AddText("S.H.R.: 0.75")
@@ -2065,31 +2065,31 @@ Public Class PdfProducer
             para3 = row2.Cells(2).AddParagraph()
 
             para1.AddText("Pressure Drop: ")
-            para1.AddText(CType(MainForm.GlyCPressureDrop.ToString(), String))
+            para1.AddText(MainForm.GlyCPressureDrop.ToString())
 
             para2.AddText("Flow Rate: ")
-            para2.AddText(CType(MainForm.GlyCFlowRate.ToString(), String))
+            para2.AddText(MainForm.GlyCFlowRate.ToString())
 
             para3.AddText("Orientation: ")
-            para3.AddText(CType(MainForm.GlyCOrientationList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.GlyCOrientationList.SelectedItem.ToString())
 
             para1 = row3.Cells(0).AddParagraph()
             para2 = row3.Cells(1).AddParagraph()
             para3 = row3.Cells(2).AddParagraph()
 
             para1.AddText("Fin Material: ")
-            para1.AddText(CType(MainForm.GlyCMaterialList.SelectedItem.ToString(), String))
+            para1.AddText(MainForm.GlyCMaterialList.SelectedItem.ToString())
 
             para2.AddText("Electrical Supply: ")
-            para2.AddText(CType(MainForm.GlyCSupplyList.SelectedItem.ToString(), String))
+            para2.AddText(MainForm.GlyCSupplyList.SelectedItem.ToString())
 
             para3.AddText("Fin Spacing: ")
-            para3.AddText(CType(MainForm.GlyCFPIList.SelectedItem.ToString(), String))
+            para3.AddText(MainForm.GlyCFPIList.SelectedItem.ToString())
 
             para2 = row4.Cells(1).AddParagraph()
 
             para2.AddText("Ranges: ")
-            para2.AddText(CType(OptionsForm.RangeNameFilter(MainForm.ProductType), String))
+            para2.AddText(OptionsForm.RangeNameFilter(MainForm.ProductType))
 
         End If '---------------Glyc-------------------
 
