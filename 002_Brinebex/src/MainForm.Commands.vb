@@ -133,7 +133,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub DiscountsToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountsToolStripMenuItem.Click
+    Private Sub DiscountsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DiscountsToolStripMenuItem.Click
         ' Without discount sets (no Discounts.xml, or none in it) there is nothing to choose.
         If DiscountManager.DiscountSets.Count = 0 Then
             MsgBox(Translate("NoDiscountSets"), MsgBoxStyle.Information, AppTitle)

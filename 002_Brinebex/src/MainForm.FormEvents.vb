@@ -307,7 +307,7 @@ Partial Public Class MainForm
     End If
   End Sub
 
-  Private Sub _FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+  Private Sub MainForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
     ' All session state is written once, at close. LastDiscountSet is applied again at load only
     ' when discount sets exist.
     My.Settings.RecentFilesList = MruList

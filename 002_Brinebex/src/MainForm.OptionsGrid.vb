@@ -547,7 +547,7 @@ Partial Public Class MainForm
         TabControl1LastSelectedTab = TabControl1.SelectedTab
     End Sub
 
-    Private Sub Test_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPartialButton.Click
+    Private Sub PrintPartialButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPartialButton.Click
         If TabControl1.SelectedIndex = 1 Then
             Dim producer As New PdfProducer(Me.ResultsGrid)
             producer.Execute()
