@@ -158,7 +158,7 @@ Partial Public Class MainForm
             For Each optgroup_name As String In option_groups.Keys
                 Dim optgroup_title As String = option_groups(optgroup_name)
                 Dim optgroup_x As Integer = .Rows.Add(optgroup_name, optgroup_title)
-                Dim optgroup_empty As Boolean = False
+                Dim optgroup_used As Boolean = False
 
                 For col_x = OptionGridFixedColumnCount To .Columns.Count - 1
                     Dim optCell As DataGridViewComboBoxCell = DirectCast(.Rows(optgroup_x).Cells(col_x), DataGridViewComboBoxCell)
@@ -202,10 +202,9 @@ Partial Public Class MainForm
                     optCell.DisplayMember = "Text"
                     optCell.ValueMember = "Self"
                     If (options.Count > 0) Then
-                        ' Despite its name, this flag becomes True once any column offers options.
                         ' A group row is removed afterwards only when no column had an option for
                         ' it.
-                        optgroup_empty = True
+                        optgroup_used = True
                         optCell.DisplayStyle = DataGridViewComboBoxDisplayStyle.DropDownButton
                         ' A cell with nothing displayed defaults to the first option.
                         If optCell.FormattedValue = "" Then
@@ -217,7 +216,7 @@ Partial Public Class MainForm
                     End If
 
                 Next col_x
-                If Not optgroup_empty Then .Rows.RemoveAt(optgroup_x)
+                If Not optgroup_used Then .Rows.RemoveAt(optgroup_x)
             Next optgroup_name
             System.Text.RegularExpressions.Regex.CacheSize = OldRegexCacheSize
 
