@@ -46,7 +46,7 @@ Partial Public NotInheritable Class SplashScreen1
         T_Translated = String.Format(T_Translated, My.Settings.BrandName, My.Settings.BrandSuffix)
         ' The formatted title, including the suffix, is used both to open the installer data and
         ' to strip the product name from its comments.
-        MyProductName = AT
+        MyProductName = at
         ApplicationTitle.Text = t
         If IsIxvofen Then ApplicationTitle.Text = ApplicationTitle.Text.ToUpper
         Try
