@@ -110,9 +110,7 @@ Namespace Printing
             Args = String.Format("-S ""{0}"" -P ""{1}"" {2} ""{3}""", Replace(server, """", ""), Replace(printer, """", ""), If(binary, "-o l", ""), filename)
 
             ' 印刷処理
-            Dim p As Process
-            p = New Process()
-            Using p
+            Using p As Process = New Process()
             p.StartInfo.FileName = "lpr"
             p.StartInfo.Arguments = Args
             p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
