@@ -68,13 +68,8 @@ Public Class CustomizeGrid
         Label1.Text = Grid.Name
 
         _Template = Brinebex.Ixvofen.PathUtil.LocateFile(MainForm.ProductType & "Template.xml")
-        _Xml = New System.Xml.XmlDataDocument()
-        ' The schema is inferred before Load so the DataSet gets a "field" table to fill.
-        Xml.DataSet.InferXmlSchema(Template, Nothing)
-        Xml.Load(Template)
-
+        LoadTemplate()
         DataGridView1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
-        DataGridView1.DataSource = _Xml.DataSet.Tables("field")
         Label1.Text = Template
 
     End Sub
@@ -84,7 +79,15 @@ Public Class CustomizeGrid
         Using editor As System.Diagnostics.Process = System.Diagnostics.Process.Start("notepad.exe", Template)
             If editor IsNot Nothing Then editor.WaitForExit()
         End Using
+        LoadTemplate()
+    End Sub
+
+    ''' <summary>
+    ''' Reads the template file into the grid.
+    ''' </summary>
+    Private Sub LoadTemplate()
         _Xml = New System.Xml.XmlDataDocument()
+        ' The schema is inferred before Load so the DataSet gets a "field" table to fill.
         Xml.DataSet.InferXmlSchema(Template, Nothing)
         Xml.Load(Template)
         DataGridView1.DataSource = _Xml.DataSet.Tables("field")
