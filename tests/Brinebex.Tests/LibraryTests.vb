@@ -44,11 +44,15 @@ Public Class LibraryTests
         File.WriteAllText(Path.Combine(folder, "de.lng.xml"),
             "<language><section name=""phrases""><entry name=""open"">Öffnen</entry></section>" &
             "<section name=""menu""><entry name=""file"">Datei</entry></section></language>")
+        File.WriteAllText(Path.Combine(folder, "en.lng.xml"), "<language><section name=""phrases""><entry name=""open"">Open...</entry></section></language>")
         Dim t As New Translator("de")
         t.DataPath = folder
         Assert.Equal("Datei", t.Translate("Menu:File"))
         Assert.Equal("Öffnen", t.Translate("Open", "menu"))
         Assert.Equal("Close", t.Translate("Close"))
+        ' A culture named in the call is read from its own file.
+        Assert.Equal("Open...", t.Translate("Open", "menu", Globalization.CultureInfo.GetCultureInfo("en")))
+        Assert.Equal("Öffnen", t.Translate("Open", "menu"))
         Dim pairs = TextValuePair.ParseList("de=Deutsch|en")
         Assert.Equal("de/Deutsch en/en", pairs(0).Value & "/" & pairs(0).Text & " " & pairs(1).Value & "/" & pairs(1).Text)
     End Sub

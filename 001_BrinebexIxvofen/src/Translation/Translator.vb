@@ -136,7 +136,8 @@ Namespace Translation
                 Dim c As CultureInfo
                 ' Example: "fr-FR.lng.xml" loses ".xml" to give "fr-FR.lng", then its last 4
                 ' characters to give "fr-FR".
-                For Each sFileName In Directory.GetFiles(DataPath, "*.lng.xml")
+                ' With no language file located, DataPath is "" and no folder is searched.
+                For Each sFileName In If(DataPath = "", New String() {}, Directory.GetFiles(DataPath, "*.lng.xml"))
                     s2 = Path.GetFileNameWithoutExtension(sFileName)
                     s2 = s2.Substring(0, s2.Length - 4)
                     c = CultureInfo.GetCultureInfo(s2)
@@ -262,6 +263,11 @@ Namespace Translation
         ''' <remarks></remarks>
         Public Overloads Function Translate(ByVal phrase As String, ByVal context As Object, ByVal culture As CultureInfo) As String Implements ITranslator.Translate
             If culture Is Nothing Then culture = Me.Culture
+            ' Another culture is read from its own file, found as a translator for that culture
+            ' finds it; this instance's file and cache stay as they are.
+            If culture.Name <> Me.Culture.Name AndAlso culture.Name <> _RequestedCulture.Name Then
+                Return (New Translator(culture) With {.DataPath = DataPath}).Translate(phrase, context, Nothing)
+            End If
             If context Is Nothing OrElse context.ToString = "" Then context = "Phrases"
 
             ' The key keeps the context's case, so "Menu" and "menu" are separate cache entries
