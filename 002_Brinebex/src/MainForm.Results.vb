@@ -348,12 +348,14 @@ Imports DRADEVOProductSelector
 
             Try
                 With ResultsDataset.Tables("field").DefaultView
-                    ' DisplayIndex is taken from the position in this sorted, filtered view, not
-                    ' from the "column" value itself, so the order has no gaps.
+                    ' DisplayIndex is taken from the position in this filtered view, ordered by
+                    ' the number in "column", not from that value itself, so the order has no
+                    ' gaps. The inferred "column" holds text, which would put "10" before "2".
                     .Sort = "column"
                     .RowFilter = "column is not null"
+                    Dim Ordered() As DataRowView = .Cast(Of DataRowView).OrderBy(Function(FieldRow) Val(FieldRow.Item("column").ToString)).ToArray
                     For Fixed As Integer = 0 To .Count - 1
-                        Dim Row As DataRowView = .Item(Fixed)
+                        Dim Row As DataRowView = Ordered(Fixed)
                         If Row.Item("column") IsNot DBNull.Value AndAlso IsNumeric(Row.Item("column")) Then
                             Dim Column As DataGridViewColumn = ResultsGrid.Columns.Item(Row.Item("name"))
                             If Column IsNot Nothing Then

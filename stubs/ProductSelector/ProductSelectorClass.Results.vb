@@ -128,12 +128,11 @@ Namespace DRADEVOProductSelector
                 element.SetAttribute("data-type", If(f.IsNumber, "number", "string"))
                 element.SetAttribute("shortdesc", f.ShortDesc)
                 If f.UnitCategory IsNot Nothing Then element.SetAttribute("unitcategory", f.UnitCategory)
-                ' The grid sorts the column text, hence two digits.
                 If columns IsNot Nothing Then
-                    If columns.ContainsKey(f.Name) Then element.SetAttribute("column", columns(f.Name).ToString("00"))
+                    If columns.ContainsKey(f.Name) Then element.SetAttribute("column", columns(f.Name).ToString())
                 ElseIf Not {"id", "visible", "best"}.Contains(f.Name) Then
                     position += 1
-                    element.SetAttribute("column", position.ToString("00"))
+                    element.SetAttribute("column", position.ToString())
                 End If
             Next
 
