@@ -81,14 +81,20 @@ Public Class GridUtil
                 ' A layout kept for another set of columns (the template changed) doesn't fit this grid.
                 If state.Length - 1 <> grid.Columns.Count Then Exit Sub
 
+                ' Each move shifts the columns between its old and new place, so the columns take
+                ' their places from the first display position up, where no later move shifts them.
+                Dim ordered As New SortedList(Of Integer, DataGridViewColumn)
                 For n As Integer = 1 To state.Length - 1
                     Dim columnState() As String = state(n).Split(",")
 
-                    grid.Columns(n - 1).DisplayIndex = Short.Parse(columnState(0))
+                    ordered(Short.Parse(columnState(0))) = grid.Columns(n - 1)
                     ' Short.Parse limits a stored width to 32767.
                     grid.Columns(n - 1).Width = Short.Parse(columnState(1))
                     grid.Columns(n - 1).Visible = Boolean.Parse(columnState(2))
-                    Console.WriteLine(String.Format("Set DisplayIndex: {0} = {1}", grid.Columns(n - 1).Name, grid.Columns(n - 1).DisplayIndex))
+                Next
+                For Each placed As KeyValuePair(Of Integer, DataGridViewColumn) In ordered
+                    placed.Value.DisplayIndex = placed.Key
+                    Console.WriteLine(String.Format("Set DisplayIndex: {0} = {1}", placed.Value.Name, placed.Value.DisplayIndex))
                 Next
             Catch ex As Exception
                 MsgBox("Error in LoadGridState" & vbCrLf & _
