@@ -1506,12 +1506,12 @@ Public Class PdfProducer
     End Sub
 
     ''' <summary>
-    ''' Appends one grid's pages to pdf. The mig parameter is replaced at once with a new document,
-    ''' so nothing the caller passes in is used or changed.
+    ''' Appends one grid's pages to pdf. The grid is laid out in a document of its own, whose
+    ''' section and table style are then added to report, the document of the RTF output.
     ''' </summary>
-    Private Sub ProcessGrid(ByVal mig As Document, ByVal pdf As PdfDocument, ByVal grid As DataGridView, _
+    Private Sub ProcessGrid(ByVal report As Document, ByVal pdf As PdfDocument, ByVal grid As DataGridView, _
                             ByVal orientation As Orientation)
-        mig = New Document()
+        Dim mig As New Document()
         mig.Styles("Normal").Font.Name = "Arial Unicode MS"
 
         PageSetupOf(mig).Orientation = orientation
@@ -1766,7 +1766,8 @@ Public Class PdfProducer
         Next
         ' Releases the graphics of the last page drawn.
         gfx.Dispose()
-
+        If report.Styles.GetIndex("table") < 0 Then report.Add(stl.Clone())
+        report.Add(sec.Clone())
 
     End Sub
 

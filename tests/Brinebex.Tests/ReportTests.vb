@@ -87,6 +87,17 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub P11_RtfOutputHoldsTheResults()
+        Selection("CA10", "CB12")
+        Dim started As Date = Now
+        Dim producer As New PdfProducer(Nothing) With {.FileFormat = PdfProducer.FileFormats.Rtf}
+        ' No program here opens RTF: the producer says so once the file is written.
+        MainFormHost.Answering(Sub() producer.Execute())
+        Dim rtf As String = Directory.GetFiles(Path.GetTempPath(), "*.rtf").Where(Function(f) File.GetLastWriteTime(f) >= started.AddSeconds(-1)).Single()
+        Assert.Contains("CB12", File.ReadAllText(rtf))
+    End Sub
+
+    <Fact>
     Public Sub P12_ExportWritesTheResultsAsSpreadsheetML()
         Dim grid As DataGridView = Selection("CA10", "CB&<12>")
         Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
