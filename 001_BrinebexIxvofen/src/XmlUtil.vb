@@ -91,7 +91,7 @@ Public Class XmlUtil
     Return result.ToString
   End Function
 
-  Private Shared Function XPathLiteral(ByVal value As String) As String
+  Public Shared Function XPathLiteral(ByVal value As String) As String
     If Not value.Contains("'") Then Return "'" & value & "'"
     If Not value.Contains("""") Then Return """" & value & """"
     Return "concat('" & value.Replace("'", "',""'"",'") & "')"

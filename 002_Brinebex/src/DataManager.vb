@@ -293,9 +293,9 @@ Public Class DataManager
         Public ReadOnly Property Description() As String
             Get
                 ' A leading "|" is dropped and the rest become spaces, so "|Fan|Coil" gives "Fan
-                ' Coil". An empty string here makes Result(0) throw IndexOutOfRangeException.
+                ' Coil". An empty entry gives an empty description.
                 Dim Result As String = Me.IniFile.GetString("Range", "Description", "No description found.")
-                If Result(0) = "|" Then Result = Mid(Result, 2)
+                If Result.StartsWith("|") Then Result = Mid(Result, 2)
                 Result = Result.Replace("|", " ")
                 Return Result
             End Get

@@ -97,6 +97,14 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub P14_ARangeWithAnEmptyDescriptionIsListedWithoutOne()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"[Range]", "Description=", "Status=Current"})
+        Assert.Equal("", New DataManager.Range(file).Description)
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
     Public Sub P15_AdiabaticCalculatorOnTwoClimates()
         Dim temperate = Adiabatic(30, 40, 21.5, 1200, 4800)
         Dim desert = Adiabatic(40, 15, 25, 1200, 4800)
@@ -120,6 +128,15 @@ Public Class DialogTests
         Dim table As New LookupTables.LookupTable(file)
         IO.File.Delete(file)
         Assert.Equal({2.0, 4.0}, {CDbl(table.Lookup("a", 1.0, 10.0)), CDbl(table.Lookup("b", 2.0, 10.0))})
+    End Sub
+
+    <Fact>
+    Public Sub P15_TextLookupTableTakesTheNearerRow()
+        Dim file As String = Path.GetTempFileName()
+        IO.File.WriteAllLines(file, {"[p]" & vbTab & "A" & vbTab & "B", "1" & vbTab & "x" & vbTab & "y", "3" & vbTab & "z" & vbTab & "w"})
+        Dim table As New LookupTables.LookupTable(file)
+        IO.File.Delete(file)
+        Assert.Equal({"z", "y"}, {table.Lookup(2.4, "A"), table.Lookup(1.4, "B")})
     End Sub
 
     <Fact>
@@ -218,6 +235,19 @@ Public Class DialogTests
             form.StatusBarToolStripMenuItem.PerformClick()
             Assert.Equal({shown, shown}, {form.ToolStrip1.Visible, form.StatusStrip.Visible})
         Next
+    End Sub
+
+    <Fact>
+    Public Sub P17_UsageLogCountsAProductTypeWithAnApostrophe()
+        Dim saved As String = Global.My.MySettings.Default.UsageLog
+        Try
+            Dim logger As New UsageLogger()
+            logger.Log("it's")
+            logger.Close()
+            Assert.Contains("<Selection type=""it's"" count=""1"" />", Global.My.MySettings.Default.UsageLog)
+        Finally
+            Global.My.MySettings.Default.UsageLog = saved
+        End Try
     End Sub
 
     <Fact>

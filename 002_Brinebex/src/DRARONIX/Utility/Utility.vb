@@ -205,8 +205,8 @@ Public Class UsageLogger
                 ' Selection counts go only to the bucket the session fell into; a missing
                 ' Selection node is first created with count 0.
                 For Each selectionType As String In Counters.Keys
-                    Const XPathNodenameByAttribute As String = "Selection[@type='{0}']"
-                    Dim xpath As String = [String].Format(XPathNodenameByAttribute, selectionType)
+                    Const XPathNodenameByAttribute As String = "Selection[@type={0}]"
+                    Dim xpath As String = [String].Format(XPathNodenameByAttribute, Brinebex.Ixvofen.XmlUtil.XPathLiteral(selectionType))
 
                     Dim selectionNode As XmlNode = Bucket.SelectSingleNode(xpath)
                     If selectionNode Is Nothing Then

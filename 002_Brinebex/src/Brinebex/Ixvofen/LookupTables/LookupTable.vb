@@ -376,10 +376,11 @@ Public Class LookupTable
         columnresult = ColumnKeys.Lookup(columnKey, CType(columnMethod, LookupMethod))
         rowresult = RowKeys.Lookup(rowKey, CType(rowMethod, LookupMethod))
 
-        ' Text tables are never interpolated. Each axis must resolve to a single Index.
+        ' Text tables are never interpolated. Each axis resolves to a single index, an
+        ' interpolated key to the nearer of its two keys.
         If DataType Is GetType(String) Then
             'return the value from the closest column, row & page
-            Return _Values(pageresult.Index, columnresult.Index, rowresult.Index)
+            Return _Values(Closest(pageresult), Closest(columnresult), Closest(rowresult))
         End If
 
         'retrieve enclosing values, interpolate by the rowKey
@@ -422,6 +423,15 @@ Public Class LookupTable
 
         ' interpolate between loPvalue and hiPvalue 
         Lookup = Interpolate(CDbl(Lookup), hiCvalue, pageresult.Factor)
+    End Function
+
+    ''' <summary>
+    ''' The selected key's index or, for a key interpolated between two keys (Value holds the
+    ''' factor), the nearer of Low and High.
+    ''' </summary>
+    Private Shared Function Closest(ByVal result As LookupResult) As Integer
+        If result.Index >= 0 OrElse result.Value Is Nothing Then Return result.Index
+        Return If(result.Factor < 0.5, result.Low, result.High)
     End Function
 
     ''' <summary>
